@@ -110,7 +110,7 @@ Partial Public Class Konfiguracja
             ' The CRC is computed over this hex text with both CRC bytes as "00". CRC_H and CRC_L
             ' are read right after the call, so it must set them from this text.
             LiczbaCCITTdoPoliczenia = Preambula & Startword & NrKomunikatuA & ParametrIJA & ParametrR1A & ParametrR2A & ParametrR3A & ParametrR4A & ParametrMW & Parametr1A & Parametr2A & Parametr3A & Parametr4A & Parametr5A & Parametr6A & Parametr7A & Parametr8A & Parametr9A & Parametr10A & Parametr11A & Parametr12A & Parametr13A & Parametr14A & CRC1 & CRC2
-            LICZENIE_CCITT_ELARM()
+            LICZENIE_CCITT_ZALVANIX()
 
             CRC1 = Dec_Hex(CRC_H)
             CRC2 = Dec_Hex(CRC_L)
@@ -198,7 +198,7 @@ Partial Public Class Konfiguracja
                         ' the same layout as the sent frame, whose CRC was computed with "00"
                         ' "00".
                         LiczbaCCITTdoPoliczenia = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & "0000"
-                        LICZENIE_CCITT_ELARM()
+                        LICZENIE_CCITT_ZALVANIX()
                         Exit While
                     End If
                 End If

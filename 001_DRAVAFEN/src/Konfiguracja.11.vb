@@ -5,7 +5,6 @@ Imports System.IO.Ports
 Partial Public Class Konfiguracja
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" Alias "Sleep" (ByVal dwMilliseconds As Integer)
 
     ''' <summary>
     ''' Turns a two-character hex string into eight bit characters, e.g. "A5" gives "1010" + "0101"

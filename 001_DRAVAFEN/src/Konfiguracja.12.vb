@@ -1,7 +1,6 @@
 Partial Public Class Konfiguracja
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     Private Sub X_Co_na_adresie()
         On Error Resume Next
@@ -165,12 +164,12 @@ Partial Public Class Konfiguracja
         '......................................................
         'odpowiedz:
 
-        CzasStart = Timer
+        CzasStart = DateAndTime.Timer
 100:
         ' Timer counts seconds since midnight and CzasStart holds it rounded to a whole number.
         ' The wait therefore lasts roughly 1.5 to 2.5 seconds. DoEvents keeps the form responding
         ' while Przyszlo_LAN is polled.
-        Do While CzasStart + 2 > Timer
+        Do While CzasStart + 2 > DateAndTime.Timer
             Application.DoEvents()
 
             ' A reply is only taken once at least 25 characters have arrived and the first one is

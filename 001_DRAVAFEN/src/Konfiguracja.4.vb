@@ -250,9 +250,9 @@ Partial Public Class Konfiguracja
             ThreadOdbierania.Start()
             BufferWy = Encoding.Default.GetBytes(Ramka)
             Client.Send(BufferWy, BufferWy.Length, EndPoint)
-            CzasStart = Timer
+            CzasStart = DateAndTime.Timer
             ' Waits up to 2 seconds of Timer, and DoEvents keeps the window responsive meanwhile.
-            Do Until CzasStart + 2 <= Timer
+            Do Until CzasStart + 2 <= DateAndTime.Timer
                 Application.DoEvents()
                 ' Accepts only 25 or more characters whose first byte matches the first byte sent.
                 If Len(Przyszlo_LAN) > 24 Then

@@ -134,9 +134,9 @@ Cos_do_wyslania = Chr(Hex_Dec(EB_hex)) & Chr(Hex_Dec(BB_hex)) & Chr(Hex_Dec(adre
         ' Timer counts seconds since midnight and is rounded here to a whole second, so the wait
         ' lasts 1.5 to 2.5 s. For example, a start at 10.4 stores 10 and waits until 12, which is
         ' 1.6 s.
-        CzasStart = Timer 'Rozpoczecie odliczania czasu w sek
+        CzasStart = DateAndTime.Timer 'Rozpoczecie odliczania czasu w sek
 
-        While CzasStart + 2 > Timer 'Pętla w której czekam na odpowiedż sterownika
+        While CzasStart + 2 > DateAndTime.Timer 'Pętla w której czekam na odpowiedż sterownika
 
             ' This keeps the form responsive during the wait.
             Application.DoEvents()

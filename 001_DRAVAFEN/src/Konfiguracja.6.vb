@@ -1,7 +1,6 @@
 Partial Public Class Konfiguracja
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
     ''' <summary>
     ''' Sends the card-erase frame to AdresBR:PortBR and waits for a reply whose checksum matches,
     ''' making up to five attempts. Blad_Odczytu_Danych ends as "tak" only when all five fail.
@@ -101,8 +100,8 @@ Partial Public Class Konfiguracja
             Przyszlo_LAN = ""
             ' Timer is seconds since midnight as a Single. Storing it in an Integer rounds it, so
             ' the wait is roughly 1.5 to 2.5 seconds.
-            CzasStart = Timer
-            Do While CzasStart + 2 > Timer
+            CzasStart = DateAndTime.Timer
+            Do While CzasStart + 2 > DateAndTime.Timer
                 Application.DoEvents()
                 ' A reply needs at least 25 characters, and its first one must be EB.
                 If Len(Przyszlo_LAN) > 24 Then

@@ -7,7 +7,6 @@ Imports System.Drawing.Printing
 Partial Public Class Konfiguracja
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     ''' <summary>
     ''' Sends the clear command to AdresBR:PortBR and waits for a reply whose checksum matches. On a

@@ -8,7 +8,6 @@ Imports System.Uri
 Partial Public Class Konfiguracja
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" Alias "Sleep" (ByVal dwMilliseconds As Integer)
 
     Private Sub X_Kasowanie_Zdarzen_FLASH()
         ' Every runtime error is skipped here, so a failing call falls through to the next line
@@ -108,8 +107,8 @@ NOWE:
         Zapytanie_LAN = System.Text.Encoding.Default.GetBytes(Send_String)
         Client.Send(Zapytanie_LAN, Zapytanie_LAN.Length, RemoteIpEndPoint)
         Przyszlo_LAN = ""
-        CzasStart = Timer
-        While CzasStart + 2 > Timer
+        CzasStart = DateAndTime.Timer
+        While CzasStart + 2 > DateAndTime.Timer
             ' This keeps the form responsive while Przyszlo_LAN is polled.
             Application.DoEvents()
             ' Only a reply of at least 25 characters whose first byte is EB is checked. Anything

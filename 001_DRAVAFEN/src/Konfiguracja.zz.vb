@@ -5,7 +5,6 @@ Imports System.Threading
 Partial Public Class Konfiguracja
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     Private Sub Klawisz_sprawdzanie_kart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_sprawdzanie_kart.Click
         ' With On Error Resume Next, reading past the end of karty.txt leaves linia empty, which

@@ -4,7 +4,6 @@ Partial Public Class Zdarzenia
     Inherits System.Windows.Forms.Form
 
 
-    Private Declare Sub Sleep Lib "kernel32" Alias "Sleep" (ByVal dwMilliseconds As Integer)
 
     ''' <summary>
     ''' With On Error Resume Next, any failed step is skipped and the next line still runs, so a

@@ -51,8 +51,8 @@ Partial Public Class Zdarzenia
             b = System.Text.ASCIIEncoding.Default.GetBytes(PR)
             Client.Send(b, b.Length, ConnectTo)
             Przyszlo_LAN = ""
-            CzasStart = Timer()
-            Do While (CzasStart + 2 > Timer)
+            CzasStart = DateAndTime.Timer()
+            Do While (CzasStart + 2 > DateAndTime.Timer)
                 ' Polling on the UI thread; DoEvents keeps the window and the progress bar
                 ' responsive.
                 Application.DoEvents()

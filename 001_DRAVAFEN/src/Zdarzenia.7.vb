@@ -5,8 +5,6 @@ Imports System.Text
 Partial Public Class Zdarzenia
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" _
-   (ByVal dwMilliseconds As Integer)
 
     Private Sub X_Ustaw_Czas()
 
@@ -177,8 +175,8 @@ REPEAT1:
         ' Timer is seconds since midnight as a Double, and assigning it to an Integer rounds it.
         ' The wait is therefore about 1.5 to 2.5 seconds: 10.4 gives 10 and waits until 12, while
         ' 10.6 gives 11 and waits until 13.
-        CzasStart = Timer
-        While CzasStart + 2 > Timer
+        CzasStart = DateAndTime.Timer
+        While CzasStart + 2 > DateAndTime.Timer
             Application.DoEvents()
             ' A reply counts only once at least 25 characters have arrived and the first one is
             ' the EB sync byte.

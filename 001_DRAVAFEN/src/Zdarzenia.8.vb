@@ -5,15 +5,12 @@ Imports System.Threading
 Partial Public Class Zdarzenia
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     ''' <summary>
-    ''' Sends the 25-byte command for device address Ktora to ADRES_BR on port NA_PORT_BR. Repeats
+    ''' Sends the 25-byte command for device address Ktora to AdresBR on port PortBR. Repeats
     ''' it until a reply with a matching checksum arrives or the attempts run out.
     ''' </summary>
     Private Sub X_Kasowanie_Zdarzen_RAM()
-        AdresBR = ADRES_BR
-        PortBR = NA_PORT_BR
         ' From here on, every runtime error is skipped and execution continues with the next
         ' statement, including a failed close, bind, parse or send.
         On Error Resume Next
@@ -99,7 +96,7 @@ Partial Public Class Zdarzenia
         LiczbaCCITTdoPoliczenia = Naaa2 + Naaaa + Licznik + Adres_VIP + Naaaa4 + Naaaa5 + Naaaa6 + Naaaa7 + Naaaa8 + Naaaa9 + Naaaa10 + Naaaa11 + Naaaa12 + Naaaa13 + Naaaa14 + Naaaa15 + Naaaa16 + Naaaa17 + Naaaa18 + Naaaa19 + Naaaa20 + Naaaa21 + Naaaa22 + Naaaa24 + Naaaa25
         ' The checksum covers all 25 fields while the last two are still 00. Then CRC_H and CRC_L
         ' fill those two slots.
-        LICZENIE_CCITT_ZALVANIX()
+        LICZENIE_CCITT_ELARM()
         Naaaa24 = Dec_Hex(CRC_H)
         Naaaa25 = Dec_Hex(CRC_L)
 
@@ -146,11 +143,11 @@ Partial Public Class Zdarzenia
         ' Timer is seconds since midnight as a Double and is rounded to an Integer here, so the
         ' wait varies: 100.6 becomes 101 and the loop runs until 103.0, about 2.4 s; 100.4 becomes
         ' 100, about 1.6 s.
-        CzasStart = Timer
+        CzasStart = DateAndTime.Timer
 9997:
 
 
-        While CzasStart + 2 > Timer
+        While CzasStart + 2 > DateAndTime.Timer
             Application.DoEvents()
             ' A reply is examined only once at least 25 characters have arrived.
             If Len(Przyszlo_LAN) > 24 Then
@@ -217,7 +214,7 @@ Partial Public Class Zdarzenia
                     LiczbaCCITTdoPoliczenia = Od1A + Od2A + Od3A + Od4A + Od5A + Od6A + Od7A + Od8A + Od9A + Od10A + Od11A + Od12A + Od13A + Od14A + Od15A + Od16A + Od17A + Od18A + Od19A + Od20A + Od21A + Od22A + Od23A + "0000"
                     ' This uses the same layout as the request: 23 bytes followed by 0000 in the
                     ' checksum slots. The result overwrites the request's CRC_H and CRC_L.
-                    LICZENIE_CCITT_ZALVANIX()
+                    LICZENIE_CCITT_ELARM()
                     Exit While
 
                 End If

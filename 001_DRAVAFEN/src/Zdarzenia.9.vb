@@ -122,9 +122,9 @@ Partial Public Class Zdarzenia
         Client.Send(buff, buff.Length, EndP)
         ' Cleared after sending so that only the reply to this request is parsed.
         Przyszlo_LAN = ""
-        CzasStart = Timer
+        CzasStart = DateAndTime.Timer
         ' Timer counts seconds, so each request waits about three seconds for a reply.
-        While CzasStart + 3 > Timer
+        While CzasStart + 3 > DateAndTime.Timer
             ' DoEvents keeps the form responsive during the wait.
             Application.DoEvents()
             ' Parsing waits until at least 25 characters have arrived.
