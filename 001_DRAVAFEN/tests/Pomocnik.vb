@@ -1,0 +1,67 @@
+Imports System.IO
+
+''' <summary>
+''' The tests' working folder, laid out as the start script lays it out: the program runs from its
+''' own folder, and the template is the file that Mono names "&lt;folder&gt;\Wz.mdb".
+''' </summary>
+Module Pomocnik
+    Public ReadOnly Folder As String = Przygotuj()
+
+    Private Function Przygotuj() As String
+        Dim katalog As String = Path.Combine(Path.GetTempPath(), "dravafen-testy-" & Guid.NewGuid().ToString("N"), "praca")
+        Directory.CreateDirectory(katalog)
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Wz.mdb"), katalog & "\Wz.mdb")
+        Environment.CurrentDirectory = katalog
+        Return katalog
+    End Function
+
+    ''' <summary>Starts from an empty working folder holding a copy of the template as the database.</summary>
+    Public Sub NowaBaza()
+        Environment.CurrentDirectory = Folder
+        For Each plik As String In Directory.GetFileSystemEntries(Folder)
+            If Directory.Exists(plik) Then Directory.Delete(plik, True) Else File.Delete(plik)
+        Next
+        File.Copy(Folder & "\Wz.mdb", "C:\Zalvanix\zalvanix.mdb")
+    End Sub
+
+    ''' <summary>Pumps the window messages until the condition holds, or fails after the time given.</summary>
+    Public Sub Czekaj(Warunek As Func(Of Boolean), Optional Sekundy As Integer = 20)
+        Dim koniec As Date = Date.Now.AddSeconds(Sekundy)
+        Do Until Warunek()
+            If Date.Now > koniec Then Throw New TimeoutException("warunek nie został spełniony")
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+    End Sub
+
+    ''' <summary>Opens the Start window as the program does and lets its set-up tick run.</summary>
+    Public Function UruchomStart() As Start
+        Dim okno As New Start()
+        okno.Show()
+        Czekaj(Function() Not okno.Timer_otwieranie_formy.Enabled AndAlso File.Exists("C:\Zalvanix\karty.txt"))
+        Return okno
+    End Function
+
+    ''' <summary>Reads one table through the program's own data layer, a row a dictionary.</summary>
+    Public Function Wiersze(Tabela As String) As List(Of Dictionary(Of String, String))
+        Dim wynik As New List(Of Dictionary(Of String, String))
+        Dim baza As New ADODB.Connection
+        baza.Open(string_bazy)
+        Dim rs As New ADODB.Recordset
+        rs.Open(Tabela, baza, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+        While Not rs.EOF
+            Dim wiersz As New Dictionary(Of String, String)
+            For Each nazwa As String In New String() {"Lp", "Num", "Nazwa", "Status", "Typ", "Port", "Adres", "Odczyt", "Par1", "Par2", "Par4", "Par5", "scieszka", "plik", "separator", "zdarzenie_wej", "NrKarty", "Data", "Godzina", "Zdarz"}
+                Try
+                    wiersz(nazwa) = rs.Fields(nazwa).Value.ToString()
+                Catch ex As IndexOutOfRangeException
+                End Try
+            Next
+            wynik.Add(wiersz)
+            rs.MoveNext()
+        End While
+        rs.Close()
+        baza.Close()
+        Return wynik
+    End Function
+End Module

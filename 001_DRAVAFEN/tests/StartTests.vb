@@ -1,0 +1,30 @@
+Imports System.IO
+
+Public Class StartTests
+    <Fact>
+    Public Sub Start_tworzy_tabele_foldery_i_plik_kart_a_drugi_start_zostawia_wiersze()
+        NowaBaza()
+        UruchomStart().Close()
+
+        Assert.True(Directory.Exists("C:\Zalvanix\DRAVAFEN"))
+        Assert.True(Directory.Exists("C:\Zalvanix\Rptxt"))
+        Assert.Equal("12345678 ABCDEFGHIJK", File.ReadAllText("C:\Zalvanix\karty.txt").Trim())
+        Assert.Empty(Wiersze("gate"))
+        Dim export = Wiersze("export")
+        Assert.Single(export)
+        Assert.Equal("C:/Zalvanix/Export/", export(0)("scieszka"))
+        Assert.Equal("P", export(0)("plik"))
+        Assert.Equal("01", export(0)("zdarzenie_wej"))
+
+        Dim baza As New ADODB.Connection
+        baza.Open(string_bazy)
+        baza.Execute("UPDATE export SET plik = 'L'")
+        baza.Execute("INSERT INTO gate (Lp, Num, Nazwa) VALUES (1, '1', 'Brama')")
+        baza.Close()
+        UruchomStart().Close()
+
+        Assert.Equal("L", Assert.Single(Wiersze("export"))("plik"))
+        Assert.Equal("Brama", Assert.Single(Wiersze("gate"))("Nazwa"))
+        Assert.Equal("", Wiersze("gate")(0)("Odczyt"))
+    End Sub
+End Class
