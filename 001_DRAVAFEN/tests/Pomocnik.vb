@@ -64,4 +64,17 @@ Module Pomocnik
         baza.Close()
         Return wynik
     End Function
+
+    ''' <summary>A click on a grid row, as the user gives it.</summary>
+    Public Sub Kliknij(Tabela As DataGridView, Wiersz As Integer)
+        Tabela.CurrentCell = Tabela.Rows(Wiersz).Cells(0)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Tabela, New Object() {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Writes a recorder's events file: card, date, time, event code, reader.</summary>
+    Public Function PlikZdarzen(ParamArray Linie As String()) As String
+        Dim plik As String = Path.GetTempFileName()
+        File.WriteAllLines(plik, Linie)
+        Return plik
+    End Function
 End Module
