@@ -88,9 +88,7 @@ Public Class KonfiguracjaTests
     Public Sub Linia_bez_odpowiedzi_nie_dostaje_OK()
         ' A recorder that is there but never answers; the program would hear its own frame
         ' on any other local address.
-        Using gluchy As New UdpClient()
-            gluchy.Client.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, True)
-            gluchy.Client.Bind(New IPEndPoint(IPAddress.Parse("127.0.0.9"), 1007))
+        Using GluchaLinia("127.0.0.9")
             DodajLinie("Brak", "127.0.0.9")
             Kliknij(Okno.Tabela_Kontrolery, 0)
         End Using

@@ -77,4 +77,41 @@ Module Pomocnik
         File.WriteAllLines(plik, Linie)
         Return plik
     End Function
+
+    ''' <summary>Adds a gate row through the program's own data layer.</summary>
+    Public Sub DodajLinieBazy(Num As Integer, Nazwa As String, Typ As String, Adres As String, Optional Status As String = "", Optional Odczyt As String = Nothing)
+        Dim baza As New ADODB.Connection
+        baza.Open(string_bazy)
+        Dim rs As New ADODB.Recordset
+        rs.Open("gate", baza, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+        rs.AddNew()
+        rs.Fields("Num").Value = Num
+        rs.Fields("Nazwa").Value = Nazwa
+        rs.Fields("Typ").Value = Typ
+        rs.Fields("Adres").Value = Adres
+        rs.Fields("Port").Value = "1007"
+        rs.Fields("Status").Value = Status
+        rs.Fields("Odczyt").Value = Odczyt
+        rs.Update()
+        baza.Close()
+    End Sub
+
+    ''' <summary>Sets one field of the export format, as Konfiguracja saves it.</summary>
+    Public Sub UstawExport(Pole As String, Wartosc As String)
+        Dim baza As New ADODB.Connection
+        baza.Open(string_bazy)
+        Dim rs As New ADODB.Recordset
+        rs.Open("export", baza, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+        rs.Fields(Pole).Value = Wartosc
+        rs.Update()
+        baza.Close()
+    End Sub
+
+    ''' <summary>A socket at a recorder's address that never answers, as a line that is down.</summary>
+    Public Function GluchaLinia(Adres As String) As Net.Sockets.UdpClient
+        Dim gluchy As New Net.Sockets.UdpClient()
+        gluchy.Client.SetSocketOption(Net.Sockets.SocketOptionLevel.Socket, Net.Sockets.SocketOptionName.ReuseAddress, True)
+        gluchy.Client.Bind(New Net.IPEndPoint(Net.IPAddress.Parse(Adres), 1007))
+        Return gluchy
+    End Function
 End Module

@@ -16,11 +16,8 @@ Public Class StartTests
         Assert.Equal("P", export(0)("plik"))
         Assert.Equal("01", export(0)("zdarzenie_wej"))
 
-        Dim baza As New ADODB.Connection
-        baza.Open(string_bazy)
-        baza.Execute("UPDATE export SET plik = 'L'")
-        baza.Execute("INSERT INTO gate (Lp, Num, Nazwa) VALUES (1, '1', 'Brama')")
-        baza.Close()
+        UstawExport("plik", "L")
+        DodajLinieBazy(0, "Brama", "E3", "127.0.0.2")
         UruchomStart().Close()
 
         Assert.Equal("L", Assert.Single(Wiersze("export"))("plik"))
