@@ -16,5 +16,10 @@ echo "$out"
 total=$(echo "$out" | sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\).*/\1 \2 \3/p' | tail -1)
 if [ -z "$total" ]; then failed=$((failed + 1)); else
   set -- $total; passed=$((passed + $1 - $2 - $3)); failed=$((failed + $2 + $3)); fi
+out=$(LANG=C.UTF-8 DOTNET_CLI_UI_LANGUAGE=en dotnet test 002_DravafenExamplesMessaging/tests/DravafenExamplesMessaging.Tests.csproj 2>&1)
+echo "$out"
+total=$(echo "$out" | sed -n 's/.*Failed: *\([0-9]*\), Passed: *\([0-9]*\),.*/\1 \2/p' | tail -1)
+if [ -z "$total" ]; then failed=$((failed + 1)); else
+  set -- $total; passed=$((passed + $2)); failed=$((failed + $1)); fi
 echo "$passed passed, $failed failed"
 [ "$failed" -eq 0 ]
