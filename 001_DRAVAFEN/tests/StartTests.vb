@@ -24,4 +24,19 @@ Public Class StartTests
         Assert.Equal("Brama", Assert.Single(Wiersze("gate"))("Nazwa"))
         Assert.Equal("", Wiersze("gate")(0)("Odczyt"))
     End Sub
+
+    <Fact>
+    Public Sub Start_dodaje_kolumne_Odczyt_do_starszej_tabeli_gate()
+        NowaBaza()
+        Dim baza As New ADODB.Connection
+        baza.Open("Data Source=C:\Zalvanix\zalvanix.mdb")
+        baza.Execute("CREATE TABLE gate (Lp int IDENTITY,Num NVarChar(3) NULL,Nazwa NVarChar(20) NULL)")
+        baza.Close()
+        UruchomStart().Close()
+        baza.Open(string_bazy)
+        Dim gate As New ADODB.Recordset
+        gate.Open("gate", baza, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+        Assert.Equal("Odczyt", gate.Fields("Odczyt").Name)
+        baza.Close()
+    End Sub
 End Class
