@@ -88,7 +88,7 @@ Public Class KonfiguracjaTests
     Public Sub Linia_bez_odpowiedzi_nie_dostaje_OK()
         ' A recorder that is there but never answers; the program would hear its own frame
         ' on any other local address.
-        Using GluchaLinia("127.0.0.9")
+        Using GniazdoRejestratora("127.0.0.9")
             DodajLinie("Brak", "127.0.0.9")
             Kliknij(Okno.Tabela_Kontrolery, 0)
         End Using
@@ -98,9 +98,7 @@ Public Class KonfiguracjaTests
 
     <Fact>
     Public Sub Odpowiedz_ze_zla_suma_CRC_jest_odrzucana()
-        Using falszywy As New UdpClient()
-            falszywy.Client.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, True)
-            falszywy.Client.Bind(New IPEndPoint(IPAddress.Parse("127.0.0.3"), 1007))
+        Using falszywy As UdpClient = GniazdoRejestratora("127.0.0.3")
             Dim odpowiadaj As New Threading.Thread(
                 Sub()
                     Try

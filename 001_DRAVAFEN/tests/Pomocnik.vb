@@ -107,8 +107,8 @@ Module Pomocnik
         baza.Close()
     End Sub
 
-    ''' <summary>A socket at a recorder's address that never answers, as a line that is down.</summary>
-    Public Function GluchaLinia(Adres As String) As Net.Sockets.UdpClient
+    ''' <summary>A socket at a recorder's address beside the program's own; left unread, it is a line that is down.</summary>
+    Public Function GniazdoRejestratora(Adres As String) As Net.Sockets.UdpClient
         Dim gluchy As New Net.Sockets.UdpClient()
         gluchy.Client.SetSocketOption(Net.Sockets.SocketOptionLevel.Socket, Net.Sockets.SocketOptionName.ReuseAddress, True)
         gluchy.Client.Bind(New Net.IPEndPoint(Net.IPAddress.Parse(Adres), 1007))

@@ -89,7 +89,7 @@ Public Class ZdarzeniaTests
 
     <Fact>
     Public Sub Linia_bez_odpowiedzi_dostaje_ERR_a_nastepna_jest_czytana()
-        Using GluchaLinia("127.0.0.8")
+        Using GniazdoRejestratora("127.0.0.8")
             Otworz("127.0.0.8")
             Okno.Klawisz_Czytaj.PerformClick()
         End Using

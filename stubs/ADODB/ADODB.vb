@@ -139,7 +139,7 @@ Public Class Recordset
         Wiersze(Biezacy)(Kolumna) = Wartosc
     End Sub
 
-    ''' <summary>Writes the new row, or the changed fields of the current row.</summary>
+    ''' <summary>Writes the new row, or the current row when a field of it was set.</summary>
     Public Sub Update()
         Dim wiersz As Object() = Wiersze(Biezacy)
         Using polecenie As New SqliteCommand("", Baza)
