@@ -45,6 +45,8 @@ namespace DravafenExamples.Messaging
 			{
                 Iso8583Message response = e.Message as Iso8583Message;
                 response.SetResponseMessageTypeIdentifier();
+                // Approved
+                response.Fields.Add(39, "00");
                 _listenerPeer.Send(response);
 			}
 		}

@@ -296,15 +296,15 @@ namespace DravafenExamples.Messaging
 
             string nombreString = "Nombre de Prueba";
             string numeroTarjetaDebito = Mensaje.Fields[TipoCampo.Field2NumeroTarjetaDebito].ToString();
-            SqlConnection cxn = new SqlConnection("Data Source=db-server.example;Initial Catalog=ProductosLorreRo;" +
+            using SqlConnection cxn = new SqlConnection("Data Source=db-server.example;Initial Catalog=ProductosLorreRo;" +
                                   "User ID=<user>;Password=<password>");
             cxn.Open();
             string strQuery = "SELECT strProducto FROM PRODUCTOS WHERE tarjetadebito = (@tarjetaDebito)";
-            SqlCommand command = cxn.CreateCommand(); 
+            using SqlCommand command = cxn.CreateCommand(); 
             command.CommandText = strQuery;
             command.Parameters.Add(new SqlParameter("@tarjetaDebito", numeroTarjetaDebito));
             StringBuilder x = new StringBuilder();
-            SqlDataReader rdr = command.ExecuteReader();
+            using SqlDataReader rdr = command.ExecuteReader();
             while (rdr.Read())
             {
                 x.Append(rdr.GetString(0));
@@ -318,6 +318,7 @@ namespace DravafenExamples.Messaging
             if (nombreString.Length < 10) longitudNombre = "0" + longitudNombre;
             longitudNombre = longitudNombre + nombreString;
             if (productos.Length < 100) longitudProductos = "0" + longitudProductos;
+            if (productos.Length < 10) longitudProductos = "0" + longitudProductos;
             longitudProductos = longitudProductos + productos;
             //Adjuntar campos
             respuesta.Fields.Add((int)TipoCampo.Field39Respuesta, CodigoRespuesta.RespuestaExitosa.ToString());
@@ -559,13 +560,13 @@ namespace DravafenExamples.Messaging
             DateTime fechaDesdePasada;
             fechaDesdePasada = DateTime.ParseExact(fechaDesde, "F", proveedorFE);
             DateTime fechaHastaPasada = DateTime.ParseExact(fechaHasta, "F", proveedorFE);
-            SqlConnection cxn = new SqlConnection("Data Source=db-server.example;Initial Catalog=ProductosLorreRo;" +
+            using SqlConnection cxn = new SqlConnection("Data Source=db-server.example;Initial Catalog=ProductosLorreRo;" +
                                   "User ID=<user>;Password=<password>");
             cxn.Open();
             string strQuery = "SELECT strMovimientos FROM MOVIMIENTOS WHERE "+
                 "tarjetadebito = @tarjetaDebito "+
                 "and NumCuenta=@nroProducto and Fecha <= @fechaHasta and Fecha >= @fechaDesde order by Fecha DESC";
-            SqlCommand command = cxn.CreateCommand();
+            using SqlCommand command = cxn.CreateCommand();
 
             SqlParameter parametro1 = new SqlParameter("@tarjetaDebito", numeroTarjetaDebito);
             SqlParameter parametro2 = new SqlParameter("@nroProducto", numeroCuenta);
@@ -579,7 +580,7 @@ namespace DravafenExamples.Messaging
             command.CommandText = strQuery;
 
             string respuesta2 = "";
-            SqlDataReader rdr = command.ExecuteReader();
+            using SqlDataReader rdr = command.ExecuteReader();
             StringBuilder x = new StringBuilder();
             while (rdr.Read())
             {
@@ -587,9 +588,9 @@ namespace DravafenExamples.Messaging
             }
             respuesta2 = x.ToString();
             cxn.Close();
-            String largo = respuesta2.Length.ToString();
+            String largo = respuesta2.Length.ToString("000");
             String indicadorRespuesta = "00";
-            largo = respuesta2 + largo;
+            largo = largo + respuesta2;
             respuesta.Fields.Add((int)TipoCampo.Field39Respuesta, CodigoRespuesta.RespuestaExitosa.ToString());
             respuesta.Fields.Add((int)TipoCampo.Field48Productos, largo);
             respuesta.Fields.Add((int)TipoCampo.Field25IndicadorRespuesta, indicadorRespuesta);

@@ -49,6 +49,7 @@ namespace DravafenExamples.Messaging.Tests
 					{
 						Iso8583Message response = Read( reader );
 						Assert.Equal( 210, response.MessageTypeIdentifier );
+						Assert.Equal( "00", response[ 39 ].ToString() );
 						Assert.Equal( new[] { "300000", "000000001000", trace, "TERM0001" },
 							new[] { response[ 3 ].ToString(), response[ 4 ].ToString(), response[ 11 ].ToString(), response[ 41 ].ToString() } );
 					}

@@ -70,6 +70,7 @@ namespace DravafenExamples.Messaging.Tests
 			Assert.Equal( "0", respuesta[ 39 ].ToString() );
 			Assert.Equal( "16Nombre de Prueba", respuesta[ 44 ].ToString() );
 			Assert.Equal( "015Ahorro;TDC Oro;", respuesta[ 48 ].ToString() );
+			Assert.Equal( "005Otro;", RespuestaPruebas.ConstruirRespuesta( Solicitud( "31.00-00", "5000" ) )[ 48 ].ToString() );
 		}
 
 		[Fact]
@@ -94,7 +95,7 @@ namespace DravafenExamples.Messaging.Tests
 			foreach ( string codigo in new[] { "30.10-00", "30.20-00" } )
 			{
 				Iso8583Message respuesta = RespuestaPruebas.ConstruirRespuesta( Solicitud( codigo, "4000" ) );
-				Assert.Equal( "M2;M1;6", respuesta[ 48 ].ToString() );
+				Assert.Equal( "006M2;M1;", respuesta[ 48 ].ToString() );
 				Assert.Equal( "00", respuesta[ 25 ].ToString() );
 			}
 		}

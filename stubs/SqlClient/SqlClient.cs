@@ -9,7 +9,7 @@ namespace System.Data.SqlClient
 	using System.IO;
 	using Microsoft.Data.Sqlite;
 
-	public class SqlConnection
+	public class SqlConnection : IDisposable
 	{
 		internal readonly SqliteConnection Sqlite;
 
@@ -44,13 +44,18 @@ namespace System.Data.SqlClient
 			Sqlite.Close();
 		}
 
+		public void Dispose()
+		{
+			Sqlite.Dispose();
+		}
+
 		public SqlCommand CreateCommand()
 		{
 			return new SqlCommand( Sqlite.CreateCommand() );
 		}
 	}
 
-	public class SqlCommand
+	public class SqlCommand : IDisposable
 	{
 		private readonly SqliteCommand _sqlite;
 
@@ -76,6 +81,11 @@ namespace System.Data.SqlClient
 			}
 			return new SqlDataReader( _sqlite.ExecuteReader() );
 		}
+
+		public void Dispose()
+		{
+			_sqlite.Dispose();
+		}
 	}
 
 	public class SqlParameter
@@ -95,7 +105,7 @@ namespace System.Data.SqlClient
 	{
 	}
 
-	public class SqlDataReader
+	public class SqlDataReader : IDisposable
 	{
 		private readonly SqliteDataReader _sqlite;
 
@@ -112,6 +122,11 @@ namespace System.Data.SqlClient
 		public string GetString( int ordinal )
 		{
 			return _sqlite.GetString( ordinal );
+		}
+
+		public void Dispose()
+		{
+			_sqlite.Dispose();
 		}
 	}
 }
