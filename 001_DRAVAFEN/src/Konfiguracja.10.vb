@@ -69,6 +69,7 @@ Partial Public Class Konfiguracja
             Od16A = ""
             Od17A = ""
             Od18A = ""
+            Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
             Przyszlo_LAN = ""
 
             Dim sye As String
@@ -129,13 +130,13 @@ Partial Public Class Konfiguracja
             ' Chr maps each value to a character and Encoding.Default turns it back into a byte.
             ' Values above 7F keep their byte only when the ANSI code page maps them one to one.
             buff = System.Text.Encoding.Default.GetBytes(sye)
+            Przyszlo_LAN = ""
             Client.Send(buff, buff.Length, server)
 
-            Przyszlo_LAN = ""
             ' Timer counts seconds, so each attempt waits up to 2 seconds for a reply. DoEvents
             ' keeps the form responding meanwhile.
             CzasStart = Microsoft.VisualBasic.Timer
-            While CzasStart + 2 > Microsoft.VisualBasic.Timer
+            While CzasStart + 2 > Microsoft.VisualBasic.Timer And Microsoft.VisualBasic.Timer + 1 > CzasStart
                 System.Windows.Forms.Application.DoEvents()
                 ' A reply is decoded only once at least 25 characters have arrived: preamble,
                 ' start word, message number, 20 parameters and two CRC bytes.
@@ -205,8 +206,8 @@ Partial Public Class Konfiguracja
             End While
 
             ' Passes only when reply bytes 24 and 25 equal the CRC computed over the reply's first
-            ' 23 bytes. Od19A to Od25A are not cleared at the top of each attempt, so they keep
-            ' what the last decoded reply set.
+            ' 23 bytes. All of Od1A to Od25A are cleared at the top of each attempt, so an attempt
+            ' with no reply fails.
             If Od24A & Od25A = Dec_Hex(CRC_H) & Dec_Hex(CRC_L) Then
                 Exit Do
             End If

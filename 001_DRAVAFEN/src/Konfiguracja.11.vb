@@ -254,7 +254,7 @@ Wyjscie:
 
                     ' The write stops at the first card whose write sets the flag to "tak".
                     If Blad_Odczytu_Danych = "tak" Then
-                        MsgBox("błąd wpisywania - wiersz: " + CStr(Linia + 1), MsgBoxStyle.Critical, "Zalvanix")
+                        MsgBox("błąd wpisywania - wiersz: " + CStr(Linia), MsgBoxStyle.Critical, "Zalvanix")
                         Exit Do
                     End If
 

@@ -169,7 +169,7 @@ Partial Public Class Konfiguracja
         ' Timer counts seconds since midnight and CzasStart holds it rounded to a whole number.
         ' The wait therefore lasts roughly 1.5 to 2.5 seconds. DoEvents keeps the form responding
         ' while Przyszlo_LAN is polled.
-        Do While CzasStart + 2 > DateAndTime.Timer
+        Do While CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer + 1 > CzasStart
             Application.DoEvents()
 
             ' A reply is only taken once at least 25 characters have arrived and the first one is
@@ -280,8 +280,8 @@ Partial Public Class Konfiguracja
         ra = New ADODB.Recordset
         ra.ActiveConnection = Com
         ' Only the current record, the first row of export, is written, so the table is expected
-        ' to hold a single row. If the table is empty, the field writes and Update fail, On Error
-        ' Resume Next skips them, and the message below is still shown.
+        ' to hold a single row. If the table is empty or the database can't be opened, the field
+        ' writes and Update fail, and the message below says that nothing was saved.
         ra.Open(ssql, Com, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
 
         ra.Fields("scieszka").Value = txt_scieszka.Text
@@ -348,6 +348,10 @@ Partial Public Class Konfiguracja
         ra.Fields("zakonczenie").Value = txt_zakonczenie.Text
 
         ra.Update()
+        If Err.Number <> 0 Then
+            MsgBox("format exportu nie został zapisany", MsgBoxStyle.Critical, "Zalvanix")
+            Exit Sub
+        End If
         ra.Close()
         Com.Close()
 

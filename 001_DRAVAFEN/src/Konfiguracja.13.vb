@@ -140,7 +140,12 @@ Partial Public Class Konfiguracja
         Dim test_wiersza, numer As String
         ' The file is opened again under its own number so that the scan starts over at the first
         ' line, which was already read and closed above.
+        Err.Clear()
         FileOpen(6, "C:\Zalvanix\karty.txt", OpenMode.Input)
+        If Err.Number <> 0 Then
+            MsgBox("Nie można odczytać pliku C:\Zalvanix\karty.txt", MsgBoxStyle.Critical, "Zalvanix")
+            Exit Sub
+        End If
         c = 0
         ilosc_liter = 0
         ' This loop has no condition of its own. Under On Error Resume Next, reading past the end

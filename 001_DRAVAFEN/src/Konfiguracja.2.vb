@@ -41,7 +41,7 @@ Partial Public Class Konfiguracja
         Wpisz_ustawienia_exportu()
         ' Focus is set at the end, after all fields are filled, so the close button ends up with
         ' the focus.
-        Me.Klawisz_Koniec.Focus()
+        Me.ActiveControl = Me.Klawisz_Koniec
 
     End Sub
 End Class

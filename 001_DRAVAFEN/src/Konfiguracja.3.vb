@@ -86,9 +86,8 @@ Partial Public Class Konfiguracja
             Dim cnbaza As New ADODB.Connection
             cnbaza.Open(string_bazy)
             Dim rs As ADODB.Recordset
-            ' The pattern is a prefix match, so Ktora 1 also matches Num 10 and 15. The fields
-            ' below are read from the first row the recordset returns.
-            Dim ssa As String = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "%' "
+            ' LIKE without wildcards matches the Num text exactly, so Ktora 1 does not match Num 10.
+            Dim ssa As String = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
             rs = New ADODB.Recordset
             rs.ActiveConnection = cnbaza
             ' Cursor type 3 is a static cursor and lock type 3 is optimistic locking, which lets
@@ -128,12 +127,13 @@ Partial Public Class Konfiguracja
                 Tabela_Kontrolery.CurrentRow.Cells("Data").Value = Od8A & "-" & Od7A & "-20" & Od6A
                 Tabela_Kontrolery.CurrentRow.Cells("Godzina").Value = Od9A & ":" & Od10A
                 Dim rs9 As ADODB.Recordset
-                Dim ssa9 As String = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "%' "
+                Dim ssa9 As String = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
                 rs9 = New ADODB.Recordset
                 rs9.ActiveConnection = cnbaza
                 rs9.Open(ssa, cnbaza, 3, 3)
-                ' A line that answers has its Status cleared and the answered type stored in Typ.
-                rs9.Fields("Status").Value = ""
+                ' A line that answers has the answered type stored in Typ; a blocked line stays
+                ' blocked until Save clears its box.
+                If "A" & rs9.Fields("Status").Value <> "AB" Then rs9.Fields("Status").Value = ""
                 rs9.Fields("Typ").Value = Od2A
                 rs9.Update()
                 rs9.Close()
@@ -200,6 +200,8 @@ Partial Public Class Konfiguracja
                 TypBR = "E4"
                 Dim Par5 As String
                 Par5 = Od4A
+                ' Save cuts Par1 to Par3 out of this text for E4 too; the frame stays hidden.
+                ramka_2430.Text = Od2A & Od3A & Od4A & Od5A & "-" & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A
                 X_Sprawdz_parametry_uzytkownika()
                 Tabela_Kontrolery.CurrentRow.Cells("Urzadzenie").Value = "DS-2440"
 
@@ -272,10 +274,11 @@ Partial Public Class Konfiguracja
             If TypBR = "E1" Then
                 Dim cnbaza2 As New ADODB.Connection
                 Dim rs2 As New ADODB.Recordset
-                Dim ssa2 As String = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "%' "
+                Dim ssa2 As String = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
                 cnbaza2.Open(string_bazy)
                 rs2.ActiveConnection = cnbaza2
                 rs2.Open(ssa2, cnbaza2, 3, 3)
+                If rs2.State = 0 OrElse rs2.EOF Then MsgBox("Linia nie została zapisana", vbCritical, "Zalvanix") : Exit Sub
                 rs2.Fields("Adres").Value = txt_IP.Text
                 rs2.Fields("Port").Value = txt_Port.Text
                 rs2.Fields("Nazwa").Value = Nazwa_urzadzenia.Text
@@ -293,10 +296,11 @@ Partial Public Class Konfiguracja
             ElseIf TypBR = "E2" Then
                 Dim cnbaza8 As New ADODB.Connection
                 Dim rs8 As New ADODB.Recordset
-                Dim ssa8 As String = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "%' "
+                Dim ssa8 As String = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
                 cnbaza8.Open(string_bazy)
                 rs8.ActiveConnection = cnbaza8
                 rs8.Open(ssa8, cnbaza8, 3, 3)
+                If rs8.State = 0 OrElse rs8.EOF Then MsgBox("Linia nie została zapisana", vbCritical, "Zalvanix") : Exit Sub
                 rs8.Fields("Adres").Value = txt_IP.Text
                 rs8.Fields("Port").Value = txt_Port.Text
                 rs8.Fields("Nazwa").Value = Nazwa_urzadzenia.Text
@@ -312,10 +316,11 @@ Partial Public Class Konfiguracja
             ElseIf TypBR = "E3" Then
                 Dim cnbaza5 As New ADODB.Connection
                 Dim rs5 As New ADODB.Recordset
-                Dim ssa5 As String = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "%' "
+                Dim ssa5 As String = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
                 cnbaza5.Open(string_bazy)
                 rs5.ActiveConnection = cnbaza5
                 rs5.Open(ssa5, cnbaza5, 3, 3)
+                If rs5.State = 0 OrElse rs5.EOF Then MsgBox("Linia nie została zapisana", vbCritical, "Zalvanix") : Exit Sub
                 rs5.Fields("Adres").Value = txt_IP.Text
                 rs5.Fields("Port").Value = txt_Port.Text
                 rs5.Fields("Nazwa").Value = Nazwa_urzadzenia.Text
@@ -377,10 +382,11 @@ Partial Public Class Konfiguracja
             ElseIf TypBR = "E4" Then
                 Dim cnbaza4 As New ADODB.Connection
                 Dim rs4 As New ADODB.Recordset
-                Dim ssa4 As String = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "%' "
+                Dim ssa4 As String = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
                 cnbaza4.Open(string_bazy)
                 rs4.ActiveConnection = cnbaza4
                 rs4.Open(ssa4, cnbaza4, 3, 3)
+                If rs4.State = 0 OrElse rs4.EOF Then MsgBox("Linia nie została zapisana", vbCritical, "Zalvanix") : Exit Sub
                 rs4.Fields("Adres").Value = txt_IP.Text
                 rs4.Fields("Port").Value = txt_Port.Text
                 rs4.Fields("Nazwa").Value = Nazwa_urzadzenia.Text
@@ -401,10 +407,11 @@ Partial Public Class Konfiguracja
             Else
                 Dim cnbaza10 As New ADODB.Connection
                 Dim rs10 As New ADODB.Recordset
-                Dim ssa10 As String = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "%' "
+                Dim ssa10 As String = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
                 cnbaza10.Open(string_bazy)
                 rs10.ActiveConnection = cnbaza10
                 rs10.Open(ssa10, cnbaza10, 3, 3)
+                If rs10.State = 0 OrElse rs10.EOF Then MsgBox("Linia nie została zapisana", vbCritical, "Zalvanix") : Exit Sub
                 rs10.Fields("Nazwa").Value = Nazwa_urzadzenia.Text
                 rs10.Fields("Adres").Value = txt_IP.Text
                 rs10.Fields("Port").Value = txt_Port.Text

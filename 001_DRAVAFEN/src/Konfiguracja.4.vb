@@ -120,7 +120,8 @@ Partial Public Class Konfiguracja
         Tabela = New Recordset
         Tabela.ActiveConnection = conn
         Tabela.Open(Zapytanie, conn, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
-        While Not Tabela.EOF
+        ' A recordset that didn't open (no database) ends the loop at once.
+        While Tabela.State = 1 AndAlso Not Tabela.EOF
             ' Matches only a Status of exactly "B", and only those rows get the Status column. The
             ' check box ends up showing the last row read.
             If "A" & Tabela.Fields.Item("Status").Value = "AB" Then
@@ -252,7 +253,7 @@ Partial Public Class Konfiguracja
             Client.Send(BufferWy, BufferWy.Length, EndPoint)
             CzasStart = DateAndTime.Timer
             ' Waits up to 2 seconds of Timer, and DoEvents keeps the window responsive meanwhile.
-            Do Until CzasStart + 2 <= DateAndTime.Timer
+            Do Until CzasStart + 2 <= DateAndTime.Timer Or DateAndTime.Timer + 1 <= CzasStart
                 Application.DoEvents()
                 ' Accepts only 25 or more characters whose first byte matches the first byte sent.
                 If Len(Przyszlo_LAN) > 24 Then

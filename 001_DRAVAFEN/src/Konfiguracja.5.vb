@@ -61,6 +61,7 @@ OdczytOdSamego_p:
         Od16A = ""
         Od17A = ""
         Od18A = ""
+        Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
         Przyszlo_LAN = ""
 
         Dim Transmit_Receive_Thread As Thread
@@ -128,15 +129,15 @@ Cos_do_wyslania = Chr(Hex_Dec(EB_hex)) & Chr(Hex_Dec(BB_hex)) & Chr(Hex_Dec(adre
         ' Chr and Encoding.Default both use the system ANSI code page. On a single-byte code page,
         ' each character turns back into the byte value it was built from.
         DataByte = Encoding.Default.GetBytes(Cos_do_wyslania)
-        Client.Send(DataByte, DataByte.Length, Server)
         Przyszlo_LAN = ""
+        Client.Send(DataByte, DataByte.Length, Server)
 
         ' Timer counts seconds since midnight and is rounded here to a whole second, so the wait
         ' lasts 1.5 to 2.5 s. For example, a start at 10.4 stores 10 and waits until 12, which is
         ' 1.6 s.
         CzasStart = DateAndTime.Timer 'Rozpoczecie odliczania czasu w sek
 
-        While CzasStart + 2 > DateAndTime.Timer 'Pętla w której czekam na odpowiedż sterownika
+        While CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer + 1 > CzasStart 'Pętla w której czekam na odpowiedż sterownika
 
             ' This keeps the form responsive during the wait.
             Application.DoEvents()

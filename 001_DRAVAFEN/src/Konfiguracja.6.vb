@@ -59,6 +59,7 @@ Partial Public Class Konfiguracja
             Od16A = ""
             Od17A = ""
             Od18A = ""
+            Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
             Przyszlo_LAN = ""
             Dim x_Status As String = "EB"
             Dim x_Adres_modułu As String = "BB"
@@ -96,12 +97,12 @@ Partial Public Class Konfiguracja
             ' Chr and Encoding.Default both use the system ANSI code page, so on a single-byte
             ' code page each character becomes one byte 0–255.
             sendarr = System.Text.Encoding.Default.GetBytes(danewyslane)
-            Client.Send(sendarr, sendarr.Length, ipend)
             Przyszlo_LAN = ""
+            Client.Send(sendarr, sendarr.Length, ipend)
             ' Timer is seconds since midnight as a Single. Storing it in an Integer rounds it, so
             ' the wait is roughly 1.5 to 2.5 seconds.
             CzasStart = DateAndTime.Timer
-            Do While CzasStart + 2 > DateAndTime.Timer
+            Do While CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer + 1 > CzasStart
                 Application.DoEvents()
                 ' A reply needs at least 25 characters, and its first one must be EB.
                 If Len(Przyszlo_LAN) > 24 Then

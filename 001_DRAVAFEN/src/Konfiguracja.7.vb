@@ -29,6 +29,7 @@ Partial Public Class Konfiguracja
 EtykietaKasowanieRAM:
         Od1 = 0 : Od2 = 0 : Od3 = 0 : Od4 = 0 : Od5 = 0 : Od6 = 0 : Od7 = 0 : Od8 = 0 : Od9 = 0 : Od10 = 0 : Od11 = 0 : Od12 = 0 : Od13 = 0 : Od14 = 0 : Od15 = 0 : Od16 = 0 : Od17 = 0 : Od18 = 0
         Od1A = "" : Od2A = "" : Od3A = "" : Od4A = "" : Od5A = "" : Od6A = "" : Od7A = "" : Od8A = "" : Od9A = "" : Od10A = "" : Od11A = "" : Od12A = "" : Od13A = "" : Od14A = "" : Od15A = "" : Od16A = "" : Od17A = "" : Od18A = ""
+        Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
         Przyszlo_LAN = ""
         Dim Wysylana_Ramka As String
         Dim UDPtoSend As String
@@ -75,14 +76,14 @@ EtykietaKasowanieRAM:
         ReceiveThread.Start()
         ' Wysyłanie danych
         receiveBytes = System.Text.Encoding.Default.GetBytes(UDPtoSend)
-        Client.Send(receiveBytes, receiveBytes.Length, RemoteIpEndPoint)
         Przyszlo_LAN = "" ' Jeżeli dojdzie coś nowego na port BR to się to zapisze a na końcu sprawdzimy syntax
+        Client.Send(receiveBytes, receiveBytes.Length, RemoteIpEndPoint)
         ' Timer returns seconds since midnight as a Double, and storing it in an Integer rounds
         ' it. The wait therefore lasts between about 1.5 and 2.5 s: a start at 100.7 is stored as
         ' 101, so polling runs until 103, which is 2.3 s.
         CzasStart = DateAndTime.Timer
 ProbaZeRamka:
-        While CzasStart + 2 > DateAndTime.Timer
+        While CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer + 1 > CzasStart
             ' Przyszlo_LAN is filled by the receive thread. DoEvents keeps the window responsive
             ' while this loop polls it.
             Application.DoEvents()

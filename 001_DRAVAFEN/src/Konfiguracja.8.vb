@@ -63,6 +63,7 @@ NOWE:
         Od16A = ""
         Od17A = ""
         Od18A = ""
+        Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
         Przyszlo_LAN = ""
         EB = "EB"
         BB = "BB"
@@ -105,10 +106,10 @@ NOWE:
         ' Chr and Encoding.Default must use the same code page, so that bytes of 0x80 and above,
         ' such as EB and BB, go out unchanged.
         Zapytanie_LAN = System.Text.Encoding.Default.GetBytes(Send_String)
-        Client.Send(Zapytanie_LAN, Zapytanie_LAN.Length, RemoteIpEndPoint)
         Przyszlo_LAN = ""
+        Client.Send(Zapytanie_LAN, Zapytanie_LAN.Length, RemoteIpEndPoint)
         CzasStart = DateAndTime.Timer
-        While CzasStart + 2 > DateAndTime.Timer
+        While CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer + 1 > CzasStart
             ' This keeps the form responsive while Przyszlo_LAN is polled.
             Application.DoEvents()
             ' Only a reply of at least 25 characters whose first byte is EB is checked. Anything

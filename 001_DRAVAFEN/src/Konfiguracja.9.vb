@@ -23,6 +23,7 @@ dasx_0:
         Od14 = 0 : Od15 = 0 : Od16 = 0 : Od17 = 0 : Od18 = 0
         Od1A = "" : Od2A = "" : Od3A = "" : Od4A = "" : Od5A = "" : Od6A = "" : Od7A = "" : Od8A = "" : Od9A = "" : Od10A = "" : Od11A = "" : Od12A = "" : Od13A = ""
         Od14A = "" : Od15A = "" : Od16A = "" : Od17A = "" : Od18A = ""
+        Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
 
         Przyszlo_LAN = ""
         '--------------------------------------------------------------------------------------------------------------
@@ -76,14 +77,14 @@ dasx_0:
         td.Start()
 
         Dim byteData As Byte() = System.Text.Encoding.Default.GetBytes(dane) '_10_
+        Przyszlo_LAN = ""
         Client.Send(byteData, byteData.Length, serverEndpoint)
 
-        Przyszlo_LAN = ""
 
         ' CzasStart is an Integer, so the start time is rounded and each wait lasts roughly 1.5 to
         ' 2.5 seconds. Timer restarts at midnight, which ends the wait at once.
         CzasStart = DateAndTime.Timer
-        Do While CzasStart + 2 > DateAndTime.Timer
+        Do While CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer + 1 > CzasStart
             ' DoEvents keeps the form and the progress bar responsive during the wait.
             Application.DoEvents()
             ' At least 25 characters must have arrived before the frame is parsed.

@@ -49,7 +49,12 @@ Partial Public Class Konfiguracja
         Blad_karty.Text = "0"
 
         Dim Licznik_kart As String = "0"
+        Err.Clear()
         FileOpen(8, "C:\Zalvanix\karty.txt", OpenMode.Input)
+        If Err.Number <> 0 Then
+            MsgBox("Nie można odczytać pliku C:\Zalvanix\karty.txt", MsgBoxStyle.Critical, "Zalvanix")
+            Exit Sub
+        End If
         Licznik_kart = "0"
         Do
             linia = ""
@@ -251,7 +256,7 @@ Partial Public Class Konfiguracja
             ' Timer is rounded to whole seconds when stored here, so the wait lasts between about
             ' 1.5 and 2.5 seconds rather than exactly 2.
             CzasStart = DateAndTime.Timer
-            Do While (CzasStart + 2) > DateAndTime.Timer
+            Do While (CzasStart + 2) > DateAndTime.Timer And DateAndTime.Timer + 1 > CzasStart
                 Application.DoEvents()
                 ' Only a reply of at least 25 characters whose first byte is EB is taken. Anything
                 ' shorter or starting with another byte keeps the loop waiting until the time runs

@@ -38,6 +38,8 @@ Partial Public Class Zdarzenia
     Private Sub Czytaj_wybrana()
         On Error Resume Next
         Blad_Odczytu_Danych = "nie"
+        ' A reply left from an earlier unit must not mark a unit that is not tested as OK.
+        Od1A = ""
         ' 999 is outside this range, so a call with no row selected stops here.
         If (Ktora >= 0 And Ktora <= 250) Then
             'ok
@@ -51,7 +53,7 @@ Partial Public Class Zdarzenia
         Kill(FolderPlikow & "\tmp.txt")
         Sleep(500)
 
-        If My.Computer.FileSystem.FileExists("\" & FolderPlikow & "\tmp.txt") Then
+        If My.Computer.FileSystem.FileExists(FolderPlikow & "\tmp.txt") Then
             MsgBox("Nie został usunięty plik tymczasowy", MsgBoxStyle.Critical, "Zalvanix")
             Exit Sub
         End If
@@ -262,7 +264,7 @@ Koniec_Analizy:
         Kill(FolderPlikow & "\tmp.txt")
         Sleep(500)
 
-        If My.Computer.FileSystem.FileExists("\" & FolderPlikow & "\tmp.txt") Then
+        If My.Computer.FileSystem.FileExists(FolderPlikow & "\tmp.txt") Then
             MsgBox("Nie został usunięty plik tymczasowy", MsgBoxStyle.Critical, "Zalvanix")
             Exit Sub
         End If
@@ -316,8 +318,8 @@ Sprawdz_nastepna:
         rs.Open(Zapytanie, cn, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
    
         ' With a static cursor RecordCount is exact, so zero rows (past the last unit) or more
-        ' than one row both set the end flag.
-        If rs.RecordCount = 1 Then
+        ' than one row both set the end flag, as does a recordset that didn't open.
+        If rs.State = 1 AndAlso rs.RecordCount = 1 Then
 
 
             PortBR = rs.Fields("Port").Value
@@ -453,6 +455,7 @@ Sprawdz_nastepna:
             End If
             X_Czytanie_linii_RAM()
             If Blad_Odczytu_Danych = "tak" Then
+                Tabela_Kontrolery.Rows(Ktora).Cells("Status").Value = "ERR"
                 GoTo Koniec_Analizy
             End If
 

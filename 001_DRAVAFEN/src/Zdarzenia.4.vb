@@ -19,14 +19,13 @@ Partial Public Class Zdarzenia
         Dim Wybrany_kontroler As String
 
         'Utworzenie polaczenia. Zaloz polaczenie, aktywnego rekordu, rekordu, przypisz/wyslij zapytanie, zaladuj dane.
-        Wybrany_kontroler = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "%' "
+        Wybrany_kontroler = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
         ADOPolaczenie = New ADODB.Connection
         ADOPolaczenie.Open(string_bazy)
         ADORs_bazy = New ADODB.Recordset
         With ADORs_bazy
             .ActiveConnection = ADOPolaczenie
-            ' LIKE with a trailing % matches every Num that starts with Ktora, so "1" also matches
-            ' "10". Only the record the recordset opens on is read.
+            ' LIKE without wildcards matches the Num text exactly, so "1" does not match "10".
             .Open(Wybrany_kontroler, ADOPolaczenie, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
             PortBR = .Fields("Port").Value
             AdresBR = .Fields("Adres").Value
@@ -160,14 +159,12 @@ Partial Public Class Zdarzenia
             ' x is the grid row index. It assumes the rows were added in the same Lp order, as
             ' Wpisz_nazwy_kontrolerow does.
             x = 0   'Dla drukowania w wierszu z okreslonym nr LP, indeks komorki wiersza
-            Do While Not .EOF
+            Do While .State = 1 AndAlso Not .EOF
                 Tabela_Kontrolery.Rows(x).Selected = True
                 Tabela_Kontrolery.Rows(x).DefaultCellStyle.BackColor = Color.Yellow
                 Tabela_Kontrolery.Rows(x).Selected = False
                 Tabela_Kontrolery.Refresh()
-                ' Num serves as the row index for the "B" case and the event counts, while x
-                ' serves for the status. They point at the same row only when Num equals the row's
-                ' zero-based position in Lp order.
+                ' Num is the line number sent to the recorder; x is its row in the grid.
                 Ktora = .Fields("Num").Value
                 PortBR = .Fields("Port").Value
                 AdresBR = .Fields("Adres").Value
@@ -210,11 +207,11 @@ Partial Public Class Zdarzenia
 
                 ' As in Sprawdz_wybrana, a null Status becomes "A" and goes on to the line test.
                 If "A" & .Fields("Status").Value = "AB" Then        'Interwencja. Wyjeci z "ERR"
-                    Tabela_Kontrolery.Rows(Ktora).Cells("Status").Value = "B"
-                    Tabela_Kontrolery.Rows(Ktora).Cells("Data").Value = ""
-                    Tabela_Kontrolery.Rows(Ktora).Cells("Godzina").Value = ""
-                    Tabela_Kontrolery.Rows(Ktora).Cells("Zdarzen").Value = ""
-                    Tabela_Kontrolery.Rows(Ktora).Cells("Zajeta").Value = ""
+                    Tabela_Kontrolery.Rows(x).Cells("Status").Value = "B"
+                    Tabela_Kontrolery.Rows(x).Cells("Data").Value = ""
+                    Tabela_Kontrolery.Rows(x).Cells("Godzina").Value = ""
+                    Tabela_Kontrolery.Rows(x).Cells("Zdarzen").Value = ""
+                    Tabela_Kontrolery.Rows(x).Cells("Zajeta").Value = ""
 
                 Else
                     Select Case TypBR
@@ -236,14 +233,14 @@ Partial Public Class Zdarzenia
                                 zdarzenia_kontroli = CInt((Od12 * 256 * 256 + Od13 * 256 + Od14) / 16)
                                 zdarzenia_pracy = 0
                                 zdarzenia_pracy = CInt((Od21 * 256 * 256 + Od22 * 256 + Od23) / 16)
-                                Tabela_Kontrolery.Rows(Ktora).Cells("Zdarzen").Value = zdarzenia_kontroli + zdarzenia_pracy
+                                Tabela_Kontrolery.Rows(x).Cells("Zdarzen").Value = zdarzenia_kontroli + zdarzenia_pracy
 
                                 If Od3A = "00" Then
-                                    Tabela_Kontrolery.Rows(Ktora).Cells("Zdarzen").Value = CStr(zdarzenia_kontroli)
-                                    Tabela_Kontrolery.Rows(Ktora).Cells("Zajeta").Value = CStr(zdarzenia_kontroli * 100 \ 8192) & " %"
+                                    Tabela_Kontrolery.Rows(x).Cells("Zdarzen").Value = CStr(zdarzenia_kontroli)
+                                    Tabela_Kontrolery.Rows(x).Cells("Zajeta").Value = CStr(zdarzenia_kontroli * 100 \ 8192) & " %"
                                 Else
-                                    Tabela_Kontrolery.Rows(Ktora).Cells("Zdarzen").Value = CStr(zdarzenia_kontroli + zdarzenia_pracy)
-                                    Tabela_Kontrolery.Rows(Ktora).Cells("Zajeta").Value = CStr((zdarzenia_kontroli + zdarzenia_pracy) * 100 \ 500000) & " %"
+                                    Tabela_Kontrolery.Rows(x).Cells("Zdarzen").Value = CStr(zdarzenia_kontroli + zdarzenia_pracy)
+                                    Tabela_Kontrolery.Rows(x).Cells("Zajeta").Value = CStr((zdarzenia_kontroli + zdarzenia_pracy) * 100 \ 500000) & " %"
                                 End If
                             Else
                                 Tabela_Kontrolery.Rows(x).Cells("Status").Value = "ERR"
@@ -315,7 +312,7 @@ Partial Public Class Zdarzenia
         Dim Wybrany_kontroler As String
 
         'Utworzenie polaczenia. Zaloz polaczenie, aktywnego rekordu, rekordu, przypisz/wyslij zapytanie, zaladuj dane.
-        Wybrany_kontroler = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "%' "
+        Wybrany_kontroler = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
         Blad_Odczytu_Danych = "nie"
 
         ADOPolaczenie = New ADODB.Connection
@@ -459,7 +456,7 @@ Partial Public Class Zdarzenia
             ' x assumes the grid rows were added in Lp order, as Wpisz_nazwy_kontrolerow does just
             ' before this runs.
             x = 0   'Dla drukowania w wierszu z okreslonym nr LP, indeks komorki wiersza
-            Do While Not .EOF
+            Do While .State = 1 AndAlso Not .EOF
 
                 Tabela_Kontrolery.Rows(x).Selected = True
                 Tabela_Kontrolery.Rows(x).DefaultCellStyle.BackColor = Color.Yellow
@@ -475,7 +472,6 @@ Partial Public Class Zdarzenia
                 ' ones into ERR.
                 Blad_Odczytu_Danych = "nie"
 
-                ' Unlike the other loops, the "B" case here writes to row x.
                 If "A" & .Fields("Status").Value = "AB" Then        'Interwencja. Wyjeci z "ERR"
                     Tabela_Kontrolery.Rows(x).Cells("Status").Value = "B"
                     Tabela_Kontrolery.Rows(x).Cells("Data").Value = ""
@@ -503,17 +499,14 @@ Partial Public Class Zdarzenia
                                 zdarzenia_kontroli = CInt((Od12 * 256 * 256 + Od13 * 256 + Od14) / 16)
                                 zdarzenia_pracy = 0
                                 zdarzenia_pracy = CInt((Od21 * 256 * 256 + Od22 * 256 + Od23) / 16)
-                                ' Counts go to row Ktora while the status goes to row x. Both are
-                                ' the same row only when Num equals the row's zero-based position
-                                ' in Lp order.
-                                Tabela_Kontrolery.Rows(Ktora).Cells("Zdarzen").Value = zdarzenia_kontroli + zdarzenia_pracy
+                                Tabela_Kontrolery.Rows(x).Cells("Zdarzen").Value = zdarzenia_kontroli + zdarzenia_pracy
 
                                 If Od3A = "00" Then
-                                    Tabela_Kontrolery.Rows(Ktora).Cells("Zdarzen").Value = CStr(zdarzenia_kontroli)
-                                    Tabela_Kontrolery.Rows(Ktora).Cells("Zajeta").Value = CStr(zdarzenia_kontroli * 100 \ 8192) & " %"
+                                    Tabela_Kontrolery.Rows(x).Cells("Zdarzen").Value = CStr(zdarzenia_kontroli)
+                                    Tabela_Kontrolery.Rows(x).Cells("Zajeta").Value = CStr(zdarzenia_kontroli * 100 \ 8192) & " %"
                                 Else
-                                    Tabela_Kontrolery.Rows(Ktora).Cells("Zdarzen").Value = CStr(zdarzenia_kontroli + zdarzenia_pracy)
-                                    Tabela_Kontrolery.Rows(Ktora).Cells("Zajeta").Value = CStr((zdarzenia_kontroli + zdarzenia_pracy) * 100 \ 500000) & " %"
+                                    Tabela_Kontrolery.Rows(x).Cells("Zdarzen").Value = CStr(zdarzenia_kontroli + zdarzenia_pracy)
+                                    Tabela_Kontrolery.Rows(x).Cells("Zajeta").Value = CStr((zdarzenia_kontroli + zdarzenia_pracy) * 100 \ 500000) & " %"
                                 End If
 
                             Else
@@ -567,7 +560,7 @@ Partial Public Class Zdarzenia
         With ADORs_bazy
             .ActiveConnection = ADOPolaczenie
             .Open(Instr_baza, ADOPolaczenie, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
-            Do While Not .EOF
+            Do While .State = 1 AndAlso Not .EOF
                 ' The values are positional and must follow the grid's column order: Num, Nazwa,
                 ' Odczyt, Status.
                 Tabela_Kontrolery.Rows.Add(.Fields("Num").Value, .Fields("Nazwa").Value, .Fields("Odczyt").Value, .Fields("Status").Value)

@@ -17,6 +17,7 @@ Partial Public Class Zdarzenia
         Do
             Od1 = 0 : Od2 = 0 : Od3 = 0 : Od4 = 0 : Od5 = 0 : Od6 = 0 : Od7 = 0 : Od8 = 0 : Od9 = 0 : Od10 = 0 : Od11 = 0 : Od12 = 0 : Od13 = 0 : Od14 = 0 : Od15 = 0 : Od16 = 0 : Od17 = 0 : Od18 = 0
             Od1A = "" : Od2A = "" : Od3A = "" : Od4A = "" : Od5A = "" : Od6A = "" : Od7A = "" : Od8A = "" : Od9A = "" : Od10A = "" : Od11A = "" : Od12A = "" : Od13A = "" : Od14A = "" : Od15A = "" : Od16A = "" : Od17A = "" : Od18A = ""
+            Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
             Przyszlo_LAN = ""
             Dim thrdUDPListener As Threading.Thread
             Dim ConnectTo As IPEndPoint
@@ -49,10 +50,10 @@ Partial Public Class Zdarzenia
             ' Bytes above 7F, such as EB and BB, rely on Chr and Encoding.Default using the same
             ' ANSI code page, so each character maps back to one byte.
             b = System.Text.ASCIIEncoding.Default.GetBytes(PR)
-            Client.Send(b, b.Length, ConnectTo)
             Przyszlo_LAN = ""
+            Client.Send(b, b.Length, ConnectTo)
             CzasStart = DateAndTime.Timer()
-            Do While (CzasStart + 2 > DateAndTime.Timer)
+            Do While (CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer + 1 > CzasStart)
                 ' Polling on the UI thread; DoEvents keeps the window and the progress bar
                 ' responsive.
                 Application.DoEvents()

@@ -176,7 +176,7 @@ REPEAT1:
         ' The wait is therefore about 1.5 to 2.5 seconds: 10.4 gives 10 and waits until 12, while
         ' 10.6 gives 11 and waits until 13.
         CzasStart = DateAndTime.Timer
-        While CzasStart + 2 > DateAndTime.Timer
+        While CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer + 1 > CzasStart
             Application.DoEvents()
             ' A reply counts only once at least 25 characters have arrived and the first one is
             ' the EB sync byte.

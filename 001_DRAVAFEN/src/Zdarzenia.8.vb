@@ -63,6 +63,7 @@ Partial Public Class Zdarzenia
         Od16A = ""
         Od17A = ""
         Od18A = ""
+        Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
 
         Przyszlo_LAN = ""
 
@@ -138,8 +139,8 @@ Partial Public Class Zdarzenia
         ' Bytes above 7F come out as sent only if Chr and Encoding.Default use the same ANSI code
         ' page.
         Dim Bin() As Byte = System.Text.Encoding.Default.GetBytes(Polecenie_Do_Wyslania)
-        Client.Send(Bin, Bin.Length, Ipendpoint)
         Przyszlo_LAN = ""
+        Client.Send(Bin, Bin.Length, Ipendpoint)
         ' Timer is seconds since midnight as a Double and is rounded to an Integer here, so the
         ' wait varies: 100.6 becomes 101 and the loop runs until 103.0, about 2.4 s; 100.4 becomes
         ' 100, about 1.6 s.
@@ -147,7 +148,7 @@ Partial Public Class Zdarzenia
 9997:
 
 
-        While CzasStart + 2 > DateAndTime.Timer
+        While CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer + 1 > CzasStart
             Application.DoEvents()
             ' A reply is examined only once at least 25 characters have arrived.
             If Len(Przyszlo_LAN) > 24 Then

@@ -68,6 +68,7 @@ Partial Public Class Zdarzenia
         Od16A = ""
         Od17A = ""
         Od18A = ""
+        Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
         Przyszlo_LAN = ""
 
 
@@ -119,12 +120,12 @@ Partial Public Class Zdarzenia
         Dane = Wysylanie2
         ' Encoding.Default turns each Chr value back into one byte through the system code page.
         buff = System.Text.Encoding.Default.GetBytes(Dane)
-        Client.Send(buff, buff.Length, EndP)
-        ' Cleared after sending so that only the reply to this request is parsed.
+        ' Cleared before sending, so that only the reply to this request is parsed.
         Przyszlo_LAN = ""
+        Client.Send(buff, buff.Length, EndP)
         CzasStart = DateAndTime.Timer
         ' Timer counts seconds, so each request waits about three seconds for a reply.
-        While CzasStart + 3 > DateAndTime.Timer
+        While CzasStart + 3 > DateAndTime.Timer And DateAndTime.Timer + 1 > CzasStart
             ' DoEvents keeps the form responsive during the wait.
             Application.DoEvents()
             ' Parsing waits until at least 25 characters have arrived.
@@ -192,6 +193,8 @@ Partial Public Class Zdarzenia
         End While
 
         If (Od24A + Od25A = Dec_Hex(CRC_H) & Dec_Hex(CRC_L)) Then
+            ' The retries count for each record on its own.
+            jjj = 20
         Else
             If jjj <> 0 Then
                 jjj = jjj - 1
@@ -225,12 +228,18 @@ Partial Public Class Zdarzenia
 
 
             ' The daily file is named "20" followed by the hex text of bytes 14 to 16.
+            Err.Clear()
             FileOpen(1, FolderPlikow + "\Rptxt\20" + Od14A + Od15A + Od16A + ".txt", OpenMode.Append)
             PrintLine(1, Od1A + Od2A + Od3A + Od4A + Od5A + Od6A + Od7A + Od8A + Od9A + Od10A + Od11A + Od12A + Od13A + Od14A + Od15A + Od16A + Od17A + Od18A + Od19A + Od20A + Od21A + Od22A + Od23A + Od24A + Od25A)
             FileClose(1)
             FileOpen(2, FolderPlikow + "\tmp.txt", OpenMode.Append)
             PrintLine(2, Od1A + Od2A + Od3A + Od4A + Od5A + Od6A + Od7A + Od8A + Od9A + Od10A + Od11A + Od12A + Od13A + Od14A + Od15A + Od16A + Od17A + Od18A + Od19A + Od20A + Od21A + Od22A + Od23A + Od24A + Od25A)
             FileClose(2)
+            ' A record that could not be stored ends the read as an error, so nothing is erased.
+            If Err.Number <> 0 Then
+                Blad_Odczytu_Danych = "tak"
+                Exit Sub
+            End If
             ' Only types E1 to E4 walk through memory; any other type stores one record and
             ' returns.
             If TypBR = "E1" Or TypBR = "E2" Or TypBR = "E3" Or TypBR = "E4" Then

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Net
 Imports System.Net.Sockets
 
 ''' <summary>The Konfiguracja window against a DS-2430 stand-in at 127.0.0.2:1007.</summary>
@@ -85,6 +84,48 @@ Public Class KonfiguracjaTests
     End Sub
 
     <Fact>
+    Public Sub Klikniecie_linii_1_czyta_jej_wiersz_a_zablokowana_zostaje_zablokowana()
+        ' Line 10's row comes first, and its number starts with 1.
+        DodajLinieBazy(10, "Dziesiąta", "E1", "127.0.0.3")
+        DodajLinieBazy(1, "Pierwsza", "E3", "127.0.0.2", "B")
+        Using nowe As New Konfiguracja()
+            nowe.Show()
+            Kliknij(nowe.Tabela_Kontrolery, 1)
+            Assert.Equal({"127.0.0.2", "OK"}, {nowe.txt_IP.Text, CStr(nowe.Tabela_Kontrolery.Rows(1).Cells("Status").Value)})
+        End Using
+        Assert.Equal({"", "B"}, Wiersze("gate").Select(Function(w) w("Status")))
+    End Sub
+
+    <Fact>
+    Public Sub Zapisz_linii_DS2440_zapisuje_parametry_z_jej_testu()
+        Dim ds2440 As New Recorder.Rejestrator("127.0.0.4", 1007, "E4")
+        ds2440.Start()
+        Try
+            DodajLinie("Brama", "127.0.0.4")
+            Kliknij(Okno.Tabela_Kontrolery, 0)
+            Okno.Klawisz_Zapisz.PerformClick()
+        Finally
+            ds2440.Zatrzymaj()
+        End Try
+        Dim linia = Wiersze("gate")(0)
+        Assert.Equal({"E4", "00", "64"}, {linia("Typ"), linia("Par1"), linia("Par2")})
+    End Sub
+
+    <Fact>
+    Public Sub Bez_bazy_okno_sie_otwiera_a_zapisy_zglaszaja_blad()
+        DodajLinie("Brama", "127.0.0.2")
+        Kliknij(Okno.Tabela_Kontrolery, 0)
+        File.Delete("C:\Zalvanix\zalvanix.mdb")
+        Using komunikaty As New Komunikaty(), nowe As New Konfiguracja()
+            nowe.Show()
+            Assert.Equal(0, nowe.Tabela_Kontrolery.RowCount)
+            Okno.Klawisz_Zapisz.PerformClick()
+            Okno.Klawisz_zapisz_export.PerformClick()
+            Assert.Equal({"Linia nie została zapisana", "format exportu nie został zapisany"}, komunikaty.Teksty)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Linia_bez_odpowiedzi_nie_dostaje_OK()
         ' A recorder that is there but never answers; the program would hear its own frame
         ' on any other local address.
@@ -99,21 +140,7 @@ Public Class KonfiguracjaTests
     <Fact>
     Public Sub Odpowiedz_ze_zla_suma_CRC_jest_odrzucana()
         Using falszywy As UdpClient = GniazdoRejestratora("127.0.0.3")
-            Dim odpowiadaj As New Threading.Thread(
-                Sub()
-                    Try
-                        Do
-                            Dim nadawca As IPEndPoint = Nothing
-                            Dim ramka As Byte() = Rejestrator.Odpowiedz(falszywy.Receive(nadawca))
-                            ramka(24) = ramka(24) Xor CByte(1)
-                            Threading.Thread.Sleep(50)
-                            falszywy.Send(ramka, 25, nadawca)
-                        Loop
-                    Catch ex As Exception
-                    End Try
-                End Sub)
-            odpowiadaj.IsBackground = True
-            odpowiadaj.Start()
+            OdpowiadajPrzez(falszywy, Rejestrator, Function(zapytanie) True)
             DodajLinie("Zła", "127.0.0.3")
             Kliknij(Okno.Tabela_Kontrolery, 0)
         End Using
@@ -166,6 +193,11 @@ Public Class KonfiguracjaTests
         Assert.Equal("01-01-2000", Komorka("Data"))
         Okno.Klawisz_Ustaw_czas.PerformClick()
         Assert.Equal(Date.Now.ToString("dd-MM-yyyy"), Komorka("Data"))
+        ' Setting the clock leaves no line picked, so Save has no row to write.
+        Using komunikaty As New Komunikaty()
+            Okno.Klawisz_Zapisz.PerformClick()
+            Assert.Equal("Linia nie została zapisana", komunikaty.Teksty.Single())
+        End Using
     End Sub
 
     <Fact>
@@ -196,6 +228,10 @@ Public Class KonfiguracjaTests
             File.WriteAllLines("C:\Zalvanix\karty.txt", {"12345678 JAN", "0000ABCE"})
             Okno.Klawisz_sprawdzanie_kart.PerformClick()
             Assert.Equal("numery kart w pamięci rejestratora i pliku karty są różne", komunikaty.Teksty.Last())
+            Using New FileStream("C:\Zalvanix\karty.txt", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+                Okno.Klawisz_sprawdzanie_kart.PerformClick()
+            End Using
+            Assert.Equal("Nie można odczytać pliku C:\Zalvanix\karty.txt", komunikaty.Teksty.Last())
         End Using
     End Sub
 
@@ -210,6 +246,10 @@ Public Class KonfiguracjaTests
             File.WriteAllLines("C:\Zalvanix\karty.txt", {"0123ABCD", "12345678 NOWAK", "", "zz"})
             Okno.Klawisz_sprawdzanie_karty.PerformClick()
             Assert.Equal("plik został sprawdzony", komunikaty.Teksty.Last())
+            Using New FileStream("C:\Zalvanix\karty.txt", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+                Okno.Klawisz_sprawdzanie_karty.PerformClick()
+            End Using
+            Assert.Equal("Nie można odczytać pliku C:\Zalvanix\karty.txt", komunikaty.Teksty.Last())
         End Using
     End Sub
 

@@ -114,4 +114,24 @@ Module Pomocnik
         gluchy.Client.Bind(New Net.IPEndPoint(Net.IPAddress.Parse(Adres), 1007))
         Return gluchy
     End Function
+
+    ''' <summary>Answers on that socket with a recorder's replies, the CRC damaged on those whose request the rule picks.</summary>
+    Public Sub OdpowiadajPrzez(Gniazdo As Net.Sockets.UdpClient, Rejestrator As Recorder.Rejestrator, Zepsuj As Func(Of Byte(), Boolean))
+        Dim watek As New Threading.Thread(
+            Sub()
+                Try
+                    Do
+                        Dim nadawca As Net.IPEndPoint = Nothing
+                        Dim zapytanie As Byte() = Gniazdo.Receive(nadawca)
+                        Dim ramka As Byte() = Rejestrator.Odpowiedz(zapytanie)
+                        If Zepsuj(zapytanie) Then ramka(24) = ramka(24) Xor CByte(1)
+                        Threading.Thread.Sleep(50)
+                        Gniazdo.Send(ramka, 25, nadawca)
+                    Loop
+                Catch ex As Exception
+                End Try
+            End Sub)
+        watek.IsBackground = True
+        watek.Start()
+    End Sub
 End Module

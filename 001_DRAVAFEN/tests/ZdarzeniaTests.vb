@@ -100,6 +100,52 @@ Public Class ZdarzeniaTests
     End Sub
 
     <Fact>
+    Public Sub Zdarzenia_zostaja_w_rejestratorze_gdy_nie_ma_gdzie_ich_zapisac()
+        ' The day's file can't be opened: the line is not erased and shows ERR.
+        Directory.CreateDirectory("C:\Zalvanix\Rptxt\20261215.txt")
+        Otworz()
+        Okno.Klawisz_Czytaj.PerformClick()
+        Assert.Equal({"ERR", "OK"}, {Wiersz(0, "Status")(0), Wiersz(1, "Status")(0)})
+        Assert.Equal(2, Rejestrator3.Zdarzenia.Count)
+        Assert.Empty(Rejestrator1.Zdarzenia)
+
+        File.Delete("C:\Zalvanix\zalvanix.mdb")
+        Okno.Klawisz_Czytaj.PerformClick()
+        Assert.Equal(2, Rejestrator3.Zdarzenia.Count)
+    End Sub
+
+    <Fact>
+    Public Sub Rozproszone_bledy_CRC_nie_przerywaja_dlugiego_odczytu()
+        Dim rejestrator As New Recorder.Rejestrator("127.0.0.6", 1007, "E3", PlikZdarzen(Enumerable.Range(10, 22).Select(Function(n) "123456" & n & " 261215 0830 01 1").ToArray()))
+        Dim odczyty As Integer = 0
+        Using zaszumiony As Net.Sockets.UdpClient = GniazdoRejestratora("127.0.0.7")
+            ' The first answer to each event request arrives damaged.
+            OdpowiadajPrzez(zaszumiony, rejestrator, Function(zapytanie) zapytanie(2) = &H58 AndAlso Threading.Interlocked.Increment(odczyty) Mod 2 = 1)
+            Otworz("127.0.0.7")
+            Kliknij(Okno.Tabela_Kontrolery, 0)
+            Okno.Klawisz_Czytaj.PerformClick()
+        End Using
+        rejestrator.Zatrzymaj()
+        Assert.Equal("OK", Wiersz(0, "Status")(0))
+        Assert.Empty(rejestrator.Zdarzenia)
+    End Sub
+
+    <Fact>
+    Public Sub Czytaj_linie_nieznanego_typu_po_sprawdzeniu_innej_daje_ERR()
+        Otworz()
+        DodajLinieBazy(3, "Nowa", "", "127.0.0.5")
+        Okno.Close()
+        Okno = New Zdarzenia()
+        Okno.Show()
+        Kliknij(Okno.Tabela_Kontrolery, 0)
+        Okno.Klawisz_Sprawdz.PerformClick()
+        Kliknij(Okno.Tabela_Kontrolery, 3)
+        Okno.Klawisz_Czytaj.PerformClick()
+        Assert.Equal("ERR", Wiersz(3, "Status")(0))
+        Assert.Equal("", Wiersze("gate")(3)("Odczyt"))
+    End Sub
+
+    <Fact>
     Public Sub Czytanie_konczy_sie_na_pierwszym_pustym_rekordzie_po_zliczonych()
         Dim pusty(22) As Byte
         Rejestrator3.Zdarzenia.Insert(0, pusty)

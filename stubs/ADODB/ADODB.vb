@@ -72,15 +72,22 @@ Public Class Recordset
 
     Public ReadOnly Property RecordCount As Integer
         Get
+            Otwarty()
             Return Wiersze.Count
         End Get
     End Property
 
     Public ReadOnly Property EOF As Boolean
         Get
+            Otwarty()
             Return Biezacy >= Wiersze.Count
         End Get
     End Property
+
+    ''' <summary>RecordCount and EOF are refused while the recordset is closed, as in ADO.</summary>
+    Private Sub Otwarty()
+        If _State = 0 Then Throw New InvalidOperationException("Operation is not allowed when the object is closed.")
+    End Sub
 
     Public ReadOnly Property Fields As Fields
         Get

@@ -58,7 +58,7 @@ Public Class Rejestrator
                 Dim zapytanie As Byte() = Gniazdo.Receive(nadawca)
                 Dim ramka As Byte() = Odpowiedz(zapytanie)
                 If ramka Is Nothing Then Continue Do
-                ' The program clears its receive buffer right after sending.
+                ' A recorder on a line answers after a short pause.
                 Threading.Thread.Sleep(50)
                 Gniazdo.Send(ramka, ramka.Length, nadawca)
             Loop
