@@ -13,9 +13,9 @@ Partial Public Class Konfiguracja
 
         Dim LiczbaProb As Integer
         '---------------------------------------------------------
-        LiczbaProb = "4"
+        LiczbaProb = 4
         Tasma.Maximum = 4
-        Tasma.Value = "0"
+        Tasma.Value = 0
 10:
         ' Every attempt clears the decoded reply, so bytes 24 and 25 from an earlier attempt are
         ' never compared again.

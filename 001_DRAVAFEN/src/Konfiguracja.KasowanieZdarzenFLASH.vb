@@ -23,9 +23,9 @@ Partial Public Class Konfiguracja
         Dim EB As String, BB As String, STN As String, POZ As String, P1 As String, P2 As String, P3 As String, P4 As String, P5 As String, P6 As String, P7 As String, P8 As String, P9 As String, P10 As String, P11 As String, P12 As String, P13 As String, P14 As String, P15 As String, P16 As String, P17 As String, P18 As String, P19 As String, CRC_H_X As String, CRC_L_X As String
         ' This counts the retries left. With 4, the frame is sent at most five times, and the
         ' progress bar steps through 1, 2, 3 and 4.
-        String_Data_Length = "4"
+        String_Data_Length = 4
         Tasma.Maximum = 4
-        Tasma.Value = "0"
+        Tasma.Value = 0
 NOWE:
         Od1 = 0
         Od2 = 0

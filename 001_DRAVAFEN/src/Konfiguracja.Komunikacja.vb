@@ -180,9 +180,9 @@ Partial Public Class Konfiguracja
         Dim EndPoint As System.Net.IPEndPoint
         ' Four retries follow the first attempt, so there are up to five sends. Each waits 2
         ' seconds for a reply, with 500 ms between attempts. The progress bar shows retries used.
-        Licznik = "4"
+        Licznik = 4
         Tasma.Maximum = 4
-        Tasma.Value = "0"
+        Tasma.Value = 0
         Do
             ' Cleared on every attempt, so a timed-out attempt leaves Od24A and Od25A empty and
             ' fails the CRC comparison.
@@ -330,7 +330,7 @@ Partial Public Class Konfiguracja
                 End If
             End If
         Loop
-        Tasma.Value = "0"
+        Tasma.Value = 0
     End Sub
 
 End Class

@@ -9,7 +9,7 @@ Partial Public Class Konfiguracja
         ramka_2430.Visible = False
         ' 999 lies outside the 0 to 250 range checked later, so other handlers treat the form as
         ' having no line picked until the cell value is read.
-        Ktora = "999"
+        Ktora = 999
         Tasma.Value = 0
         ' The table stays disabled until the end of the handler, so a second click cannot start
         ' another test while this one runs.
@@ -52,7 +52,7 @@ Partial Public Class Konfiguracja
         Od16A = ""
         Od17A = ""
         Od18A = ""
-        Ktora = "999"
+        Ktora = 999
         AdresBR = "XX"
         PortBR = 1007
         NazwaBR = "XX"
@@ -517,7 +517,7 @@ Partial Public Class Konfiguracja
         End If
 
         ramka_2430.Visible = False
-        Ktora = "999"
+        Ktora = 999
     End Sub
 
     ''' <summary>

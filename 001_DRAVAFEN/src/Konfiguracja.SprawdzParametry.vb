@@ -14,9 +14,9 @@ Partial Public Class Konfiguracja
         Blad_Odczytu_Danych = "nie"
 
         'początek pętli odczytania wartości //////////////////////////////////////////////////////////////////////////////////////////////////////
-        Dim ile As Integer = "4" 'ilosc prob odczytania danych
+        Dim ile As Integer = 4 'ilosc prob odczytania danych
         Tasma.Maximum = 4
-        Tasma.Value = "0"
+        Tasma.Value = 0
 
 dasx_0:
         Od1 = 0 : Od2 = 0 : Od3 = 0 : Od4 = 0 : Od5 = 0 : Od6 = 0 : Od7 = 0 : Od8 = 0 : Od9 = 0 : Od10 = 0 : Od11 = 0 : Od12 = 0 : Od13 = 0

@@ -55,7 +55,7 @@ Partial Public Class Konfiguracja
             MsgBox("Nie można odczytać pliku C:\Zalvanix\karty.txt", MsgBoxStyle.Critical, "Zalvanix")
             Exit Sub
         End If
-        Licznik_kart = "0"
+        Licznik_kart = 0
         Do
             linia = ""
             Input(8, linia)
@@ -110,9 +110,9 @@ Partial Public Class Konfiguracja
         Client = New UdpClient(CInt(txt_Port.Text))
         Blad_Odczytu_Danych = "nie"
 
-        l_max_petli = "4"
+        l_max_petli = 4
         Tasma.Maximum = 4
-        Tasma.Value = "0"
+        Tasma.Value = 0
 
         Do
             ' Every reply field is cleared on each attempt so that values left from an earlier

@@ -19,9 +19,9 @@ Partial Public Class Konfiguracja
         Blad_Odczytu_Danych = "nie"
         Dim DataByte() As Byte
         Dim Licznik_odczytu As Integer
-        Licznik_odczytu = "4"
+        Licznik_odczytu = 4
         Tasma.Maximum = 4
-        Tasma.Value = "0"
+        Tasma.Value = 0
 
 OdczytOdSamego_p:
 

@@ -28,9 +28,9 @@ Partial Public Class Konfiguracja
         Blad_Odczytu_Danych = "nie"
 
         Dim buff As [Byte]() 'var BufferD? s³u¿y do wysy³ania komunikatów
-        Dim i As Integer = "4"
+        Dim i As Integer = 4
         Tasma.Maximum = 4
-        Tasma.Value = "0"
+        Tasma.Value = 0
 
         Do 'DO
             Od1 = 0
@@ -214,7 +214,7 @@ Partial Public Class Konfiguracja
 
             ' i counts down from 4 to 0, so there are five attempts in all. The read error is set
             ' only after the fifth failure.
-            If i = "0" Then
+            If i = 0 Then
                 Blad_Odczytu_Danych = "tak"
                 Exit Do
             End If
@@ -228,7 +228,7 @@ Partial Public Class Konfiguracja
 
         Loop 'DO
 
-        Tasma.Value = "0"
+        Tasma.Value = 0
 
     End Sub
 

@@ -117,10 +117,9 @@ Partial Public Class Konfiguracja
     Dim NazwaBR, StatusBR, TypBR As String
     Dim Nazwa0, Nazwa1, Nazwa2, Nazwa3, Nazwa4, Nazwa5, Nazwa6, Nazwa7 As String
     ''' <summary>
-    ''' The string literal is converted to the Integer 999 when the form is constructed. This
-    ''' implicit conversion compiles only while Option Strict is Off.
+    ''' 999 means that no line is picked; lines are numbered 0 to 250.
     ''' </summary>
-    Dim Ktora As Integer = "999"
+    Dim Ktora As Integer = 999
     Dim RodzajCzytnika, PortCz As String
     ''' <summary>
     ''' Short is signed 16-bit, range -32768 to 32767. A value stored here above 32767 overflows

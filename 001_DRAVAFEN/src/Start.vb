@@ -97,7 +97,7 @@ Public Class Start
         Dim conn_baza_gate_open As Integer = conn_baza_gate.State
         ' State 1 (adStateOpen) means the gate table exists. If it stays 0, the table is created
         ' below.
-        If conn_baza_gate_open = "1" Then
+        If conn_baza_gate_open = 1 Then
             ' Fields("Odczyt") raises an error when the column is missing, so the assignment is
             ' skipped and the variable stays Nothing. That differs from "Odczyt" and triggers the
             ' ALTER TABLE.

@@ -11,8 +11,8 @@ Partial Public Class Zdarzenia
     ''' </summary>
     Private Sub Klawisz_Czytaj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_Czytaj.Click
         On Error Resume Next
-        ' Ktora is an Integer, so "999" is converted to a number before the comparison.
-        If Ktora = "999" Then
+        ' 999 reads every unit. Any other value reads only the selected row.
+        If Ktora = 999 Then
             Wpisz_nazwy_kontrolerow()
             Czytaj_wszystkie()
         Else
@@ -31,8 +31,8 @@ Partial Public Class Zdarzenia
         Klawisz_Ustaw_czas.Text = "Ustaw czas - wszystkie"
         ' Putting Ktora back to 999 and the button labels back to the "all" wording returns the
         ' form to whole-list mode after every run.
-        Ktora = "999"
-        Tasma.Value = "0"
+        Ktora = 999
+        Tasma.Value = 0
     End Sub
 
     Private Sub Czytaj_wybrana()
@@ -292,7 +292,7 @@ Sprawdz_nastepna:
         Tabela_Kontrolery.Refresh()
 
         ' These defaults remain if the record's Port or Adres cannot be read.
-        PortBR = "1007"
+        PortBR = 1007
         AdresBR = "XX"
       
         DoOdczytania.Text = ""
@@ -527,8 +527,8 @@ Odczytana_wszystkie:
 
     Private Sub Klawisz_Sprawdz_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_Sprawdz.Click
         On Error Resume Next
-        ' "999" runs the check over every unit. Any other value checks only the selected row.
-        If Ktora = "999" Then
+        ' 999 runs the check over every unit. Any other value checks only the selected row.
+        If Ktora = 999 Then
             Wpisz_nazwy_kontrolerow()
             Sprawdz_wszystkie()
         Else
@@ -546,8 +546,8 @@ Odczytana_wszystkie:
         Klawisz_Sprawdz.Text = "Sprawdź wszystkie"
         Klawisz_Czytaj.Text = "Czytaj wszystkie"
         Klawisz_Ustaw_czas.Text = "Ustaw czas - wszystkie"
-        Ktora = "999"
-        Tasma.Value = "0"
+        Ktora = 999
+        Tasma.Value = 0
     End Sub
 
 End Class

@@ -21,12 +21,12 @@ Partial Public Class Zdarzenia
         Dana = 20
         Blad_Odczytu_Danych = "nie"
         Dim jjj As Integer = 20
-        Tasma.Value = "0"
+        Tasma.Value = 0
 
         ' The address starts from zero on every call.
-        Adres_HHI = "0"
-        Adres_HI = "0"
-        Adres_LO = "0"
+        Adres_HHI = 0
+        Adres_HI = 0
+        Adres_LO = 0
 
 20:
         ' Each retry and each next record comes back here and clears the parsed reply before a new

@@ -20,9 +20,9 @@ Partial Public Class Zdarzenia
 
         ' This stays "nie" unless every attempt fails, in which case it is set to "tak".
         Blad_Odczytu_Danych = "nie"
-        Dim Licznik_Powtorzen As Integer = "4"
+        Dim Licznik_Powtorzen As Integer = 4
         Tasma.Maximum = 4
-        Tasma.Value = "0"
+        Tasma.Value = 0
 9999:
 
         ' Each retry jumps back to label 9999 and rebuilds the frame from scratch.

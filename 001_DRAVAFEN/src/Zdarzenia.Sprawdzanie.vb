@@ -276,7 +276,7 @@ Partial Public Class Zdarzenia
         On Error Resume Next
         Dim x As Integer
 
-        If Ktora = "999" Then
+        If Ktora = 999 Then
             Wpisz_nazwy_kontrolerow()
             Ustaw_czas_wszystkie()
         Else
@@ -296,8 +296,8 @@ Partial Public Class Zdarzenia
         Klawisz_Czytaj.Text = "Czytaj wszystkie"
         Klawisz_Ustaw_czas.Text = "Ustaw czas - wszystkie"
         ' The form returns to the all-controllers state, matching the captions set above.
-        Ktora = "999"
-        Tasma.Value = "0"
+        Ktora = 999
+        Tasma.Value = 0
 
     End Sub
 

@@ -19,9 +19,9 @@ Partial Public Class Zdarzenia
         Blad_Odczytu_Danych = "nie"
 
         Dim Liczba_Prob As Integer
-        Liczba_Prob = "4"
+        Liczba_Prob = 4
         Tasma.Maximum = 4
-        Tasma.Value = "0"
+        Tasma.Value = 0
 REPEAT1:
         ' Every attempt clears the previous reply so stale bytes cannot pass the checksum test.
         Od1 = 0
@@ -272,7 +272,7 @@ REPEAT2:
 
         End If
         ' The bar is reset whether the clock was set or the error was flagged.
-        Tasma.Value = "0"
+        Tasma.Value = 0
     End Sub
 
 End Class

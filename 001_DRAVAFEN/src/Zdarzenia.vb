@@ -129,11 +129,10 @@ Partial Public Class Zdarzenia
     Dim TypBR As String
     Dim RodzajBR As String
     ''' <summary>
-    ''' The string literal is converted to Integer when the form is constructed, giving 999.
-    ''' Autonumer gets 99999 the same way, which requires Option Strict Off.
+    ''' 999 means that no single controller is picked, so the buttons act on all of them.
     ''' </summary>
-    Dim Ktora As Integer = "999"
-    Dim Autonumer As Integer = "99999"
+    Dim Ktora As Integer = 999
+    Dim Autonumer As Integer = 99999
 
     Dim Karta As String
     Dim Uprawnienia As String
