@@ -74,59 +74,59 @@ Partial Public Class Konfiguracja
 
         ' Frame layout, 25 bytes: 1-3 are EB BB 57, 4 is Ktora, 5 is AdrHI, 6 is AdrLO, 7-23 are
         ' zero, and 24-25 hold CRC_H and CRC_L.
-        Dim BAJA0 As String = "EB"
-        Dim BAJA0_1 As String
-        Dim BAJA0_2 As String
-        Dim BAJA0_3 As String
-        Dim BAJA0_4 As String
-        Dim BAJA0_5 As String
-        Dim BAJA0_6 As String
-        Dim BAJA0_7 As String
-        Dim BAJA0_8 As String
-        Dim BAJA0_9 As String
-        Dim BAJA0_10 As String
+        Dim Bajt1 As String = "EB"
+        Dim Bajt10 As String
+        Dim Bajt11 As String
+        Dim Bajt12 As String
+        Dim Bajt13 As String
+        Dim Bajt14 As String
+        Dim Bajt15 As String
+        Dim Bajt16 As String
+        Dim Bajt17 As String
+        Dim Bajt18 As String
+        Dim Bajt19 As String
 
-        Dim BAJA1 As String = "BB"
-        Dim BAJA1_1 As String
-        Dim BAJA1_2 As String
-        Dim BAJA1_3 As String
-        Dim BAJA1_4 As String
-        Dim BAJA1_5 As String
-        Dim BAJA1_6 As String
+        Dim Bajt2 As String = "BB"
+        Dim Bajt20 As String
+        Dim Bajt21 As String
+        Dim Bajt22 As String
+        Dim Bajt23 As String
+        Dim Bajt24 As String
+        Dim Bajt25 As String
 
-        Dim BAJA2 As String = "57"
-        Dim BAJA2_1 As String = Dec_Hex(Ktora)
-        Dim BAJA2_2 As String = Dec_Hex(AdrHI)
-        Dim BAJA2_3 As String = Dec_Hex(AdrLO)
-        Dim BAJA2_4 As String = "00"
-        Dim BAJA2_5 As String = "00"
-        Dim BAJA2_6 As String = "00"
+        Dim Bajt3 As String = "57"
+        Dim Bajt4 As String = Dec_Hex(Ktora)
+        Dim Bajt5 As String = Dec_Hex(AdrHI)
+        Dim Bajt6 As String = Dec_Hex(AdrLO)
+        Dim Bajt7 As String = "00"
+        Dim Bajt8 As String = "00"
+        Dim Bajt9 As String = "00"
 
-        BAJA0_1 = "00"
-        BAJA0_2 = "00"
-        BAJA0_3 = "00"
-        BAJA0_4 = "00"
-        BAJA0_5 = "00"
-        BAJA0_6 = "00"
-        BAJA0_7 = "00"
-        BAJA0_8 = "00"
-        BAJA0_9 = "00"
-        BAJA0_10 = "00"
-        BAJA1_1 = "00"
-        BAJA1_2 = "00"
-        BAJA1_3 = "00"
-        BAJA1_4 = "00"
-        BAJA1_5 = "00"
-        BAJA1_6 = "00"
+        Bajt10 = "00"
+        Bajt11 = "00"
+        Bajt12 = "00"
+        Bajt13 = "00"
+        Bajt14 = "00"
+        Bajt15 = "00"
+        Bajt16 = "00"
+        Bajt17 = "00"
+        Bajt18 = "00"
+        Bajt19 = "00"
+        Bajt20 = "00"
+        Bajt21 = "00"
+        Bajt22 = "00"
+        Bajt23 = "00"
+        Bajt24 = "00"
+        Bajt25 = "00"
 
-        ' The CRC is computed over all 25 bytes while bytes 24 and 25 (BAJA1_5, BAJA1_6) are still
+        ' The CRC is computed over all 25 bytes while bytes 24 and 25 (Bajt24, Bajt25) are still
         ' "00"; only afterwards are they replaced by CRC_H and CRC_L. Swapping these steps would
         ' feed the previous CRC into the new one.
-        LiczbaCCITTdoPoliczenia = BAJA0 + BAJA1 + BAJA2 + BAJA2_1 + BAJA2_2 + BAJA2_3 + BAJA2_4 + BAJA2_5 + BAJA2_6 + BAJA0_1 + BAJA0_2 + BAJA0_3 + BAJA0_4 + BAJA0_5 + BAJA0_6 + BAJA0_7 + BAJA0_8 + BAJA0_9 + BAJA0_10 + BAJA1_1 + BAJA1_2 + BAJA1_3 + BAJA1_4 + BAJA1_5 + BAJA1_6
+        LiczbaCCITTdoPoliczenia = Bajt1 + Bajt2 + Bajt3 + Bajt4 + Bajt5 + Bajt6 + Bajt7 + Bajt8 + Bajt9 + Bajt10 + Bajt11 + Bajt12 + Bajt13 + Bajt14 + Bajt15 + Bajt16 + Bajt17 + Bajt18 + Bajt19 + Bajt20 + Bajt21 + Bajt22 + Bajt23 + Bajt24 + Bajt25
         LICZENIE_CCITT_ZALVANIX()
 
-        BAJA1_5 = Dec_Hex(CRC_H)
-        BAJA1_6 = Dec_Hex(CRC_L)
+        Bajt24 = Dec_Hex(CRC_H)
+        Bajt25 = Dec_Hex(CRC_L)
         '-----------------------------------------------------------
 
         Me.Refresh()
@@ -140,7 +140,7 @@ Partial Public Class Konfiguracja
         Dim Nadawanie As String
         ' Each hex pair becomes one character, and Encoding.Default turns each character into one
         ' byte, giving 25 bytes.
-        Nadawanie = Chr(Hex_Dec(BAJA0)) + Chr(Hex_Dec(BAJA1)) + Chr(Hex_Dec(BAJA2)) + Chr(Hex_Dec(BAJA2_1)) + Chr(Hex_Dec(BAJA2_2)) + Chr(Hex_Dec(BAJA2_3)) + Chr(Hex_Dec(BAJA2_4)) + Chr(Hex_Dec(BAJA2_5)) + Chr(Hex_Dec(BAJA2_6)) + Chr(Hex_Dec(BAJA0_1)) + Chr(Hex_Dec(BAJA0_2)) + Chr(Hex_Dec(BAJA0_3)) + Chr(Hex_Dec(BAJA0_4)) + Chr(Hex_Dec(BAJA0_5)) + Chr(Hex_Dec(BAJA0_6)) + Chr(Hex_Dec(BAJA0_7)) + Chr(Hex_Dec(BAJA0_8)) + Chr(Hex_Dec(BAJA0_9)) + Chr(Hex_Dec(BAJA0_10)) + Chr(Hex_Dec(BAJA1_1)) + Chr(Hex_Dec(BAJA1_2)) + Chr(Hex_Dec(BAJA1_3)) + Chr(Hex_Dec(BAJA1_4)) + Chr(Hex_Dec(BAJA1_5)) + Chr(Hex_Dec(BAJA1_6))
+        Nadawanie = Chr(Hex_Dec(Bajt1)) + Chr(Hex_Dec(Bajt2)) + Chr(Hex_Dec(Bajt3)) + Chr(Hex_Dec(Bajt4)) + Chr(Hex_Dec(Bajt5)) + Chr(Hex_Dec(Bajt6)) + Chr(Hex_Dec(Bajt7)) + Chr(Hex_Dec(Bajt8)) + Chr(Hex_Dec(Bajt9)) + Chr(Hex_Dec(Bajt10)) + Chr(Hex_Dec(Bajt11)) + Chr(Hex_Dec(Bajt12)) + Chr(Hex_Dec(Bajt13)) + Chr(Hex_Dec(Bajt14)) + Chr(Hex_Dec(Bajt15)) + Chr(Hex_Dec(Bajt16)) + Chr(Hex_Dec(Bajt17)) + Chr(Hex_Dec(Bajt18)) + Chr(Hex_Dec(Bajt19)) + Chr(Hex_Dec(Bajt20)) + Chr(Hex_Dec(Bajt21)) + Chr(Hex_Dec(Bajt22)) + Chr(Hex_Dec(Bajt23)) + Chr(Hex_Dec(Bajt24)) + Chr(Hex_Dec(Bajt25))
         Przyszlo_LAN = ""
 
         Dim Wysylanie As Net.IPEndPoint
@@ -165,7 +165,6 @@ Partial Public Class Konfiguracja
         'odpowiedz:
 
         CzasStart = DateAndTime.Timer
-100:
         ' Timer counts seconds since midnight and CzasStart holds it rounded to a whole number.
         ' The wait therefore lasts roughly 1.5 to 2.5 seconds. DoEvents keeps the form responding
         ' while Przyszlo_LAN is polled.
@@ -272,17 +271,17 @@ Partial Public Class Konfiguracja
         Dim ssql As String
         ssql = "SELECT * FROM export"
 
-        Dim Com As ADODB.Connection
-        Com = New ADODB.Connection
-        Com.Open(string_bazy)
+        Dim Polaczenie As ADODB.Connection
+        Polaczenie = New ADODB.Connection
+        Polaczenie.Open(string_bazy)
 
         Dim ra As ADODB.Recordset
         ra = New ADODB.Recordset
-        ra.ActiveConnection = Com
+        ra.ActiveConnection = Polaczenie
         ' Only the current record, the first row of export, is written, so the table is expected
         ' to hold a single row. If the table is empty or the database can't be opened, the field
         ' writes and Update fail, and the message below says that nothing was saved.
-        ra.Open(ssql, Com, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+        ra.Open(ssql, Polaczenie, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
 
         ra.Fields("scieszka").Value = txt_scieszka.Text
         ' "P" is stored when one file is chosen, otherwise "L".
@@ -353,7 +352,7 @@ Partial Public Class Konfiguracja
             Exit Sub
         End If
         ra.Close()
-        Com.Close()
+        Polaczenie.Close()
 
         MsgBox("format exportu został zapisany", MsgBoxStyle.Information, "Zalvanix")
 

@@ -135,9 +135,9 @@ Partial Public Class Konfiguracja
             MsgBox("Plik C:\Zalvanix\karty.txt zawiera rekord wzorcowy." + Chr(13) + Chr(10) + "Proszę wpisać numery kart oraz kod pracownika w programie kadrowo-płacowym, który będzie importował dane." + Chr(13) + Chr(10) + "Jeżeli dane nie będą przekształacane może być wpisany tylko numer karty.", MsgBoxStyle.OkOnly Or MsgBoxStyle.Information, "Zalvanix")
             Exit Sub
         End If
-        Dim Test As String
-        Dim B, c, ilosc_liter As Integer
-        Dim test_wiersza, numer As String
+        Dim Znak As String
+        Dim B, nr_wiersza As Integer
+        Dim numer As String
         ' The file is opened again under its own number so that the scan starts over at the first
         ' line, which was already read and closed above.
         Err.Clear()
@@ -146,8 +146,7 @@ Partial Public Class Konfiguracja
             MsgBox("Nie można odczytać pliku C:\Zalvanix\karty.txt", MsgBoxStyle.Critical, "Zalvanix")
             Exit Sub
         End If
-        c = 0
-        ilosc_liter = 0
+        nr_wiersza = 0
         ' This loop has no condition of its own. Under On Error Resume Next, reading past the end
         ' of the file is skipped and leaves wiersz empty, so the length test below ends the scan.
         Do While 0 = 0
@@ -155,22 +154,21 @@ Partial Public Class Konfiguracja
             Input(6, wiersz)
             ' Only the first 8 characters are checked, so anything after the card number on the
             ' line is ignored. For example, a line starting "0012AB3F" passes the check.
-            test_wiersza = Mid(wiersz, 1, 8)
+            numer = Mid(wiersz, 1, 8)
             ' This counts the lines read, starting at 1, and is the card index shown in the error
             ' message.
-            ilosc_liter = ilosc_liter + 1
-            numer = test_wiersza
+            nr_wiersza = nr_wiersza + 1
             ' The first line shorter than 8 characters ends the scan without an error, and any
             ' lines after it are not checked.
             If Len(numer) = 8 Then
                 B = 1
                 Do While B < 9
-                    Test = Mid(numer, B, 1)
+                    Znak = Mid(numer, B, 1)
                     ' Only digits and uppercase A-F are accepted, so a lowercase hex digit counts
                     ' as a bad character.
-                    If Test = "0" Or Test = "1" Or Test = "2" Or Test = "3" Or Test = "4" Or Test = "5" Or Test = "6" Or Test = "7" Or Test = "8" Or Test = "9" Or Test = "A" Or Test = "B" Or Test = "C" Or Test = "D" Or Test = "E" Or Test = "F" Then
+                    If Znak = "0" Or Znak = "1" Or Znak = "2" Or Znak = "3" Or Znak = "4" Or Znak = "5" Or Znak = "6" Or Znak = "7" Or Znak = "8" Or Znak = "9" Or Znak = "A" Or Znak = "B" Or Znak = "C" Or Znak = "D" Or Znak = "E" Or Znak = "F" Then
                     Else
-                        MsgBox("Karta " + CStr(ilosc_liter) + " - niedozwolony znak")
+                        MsgBox("Karta " + CStr(nr_wiersza) + " - niedozwolony znak")
                         FileClose(6)
                         Exit Sub
                     End If

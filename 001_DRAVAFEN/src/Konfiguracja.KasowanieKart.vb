@@ -16,7 +16,7 @@ Partial Public Class Konfiguracja
         Blad_Odczytu_Danych = "nie"
         Dim sendarr() As Byte
         Dim danewyslane As String
-        Dim iwu As System.Threading.Thread : Dim ipend As System.Net.IPEndPoint
+        Dim ReceiveThread As System.Threading.Thread : Dim RemoteIpEndPoint As System.Net.IPEndPoint
         ' Attempts: Proby goes 4, 3, 2, 1, 0, so there are five sends. The failure flag is set
         ' after the fifth.
         Dim Proby As Integer = 4
@@ -61,11 +61,11 @@ Partial Public Class Konfiguracja
             Od18A = ""
             Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
             Przyszlo_LAN = ""
-            Dim x_Status As String = "EB"
-            Dim x_Adres_modułu As String = "BB"
+            Dim x_Nadawca As String = "EB"
+            Dim x_Odbiorca As String = "BB"
             ' =====================000 EB BB 55 1A 00 00 00 00 00| 00 00 00 00 00 00 00 00 00 00 00 00 00 
-            Dim x_Rozkaz_Dane As String = "55"
-            Dim x_Ktora_karta As String = Dec_Hex(Ktora)
+            Dim x_Rozkaz As String = "55"
+            Dim x_Linia As String = Dec_Hex(Ktora)
             Dim x_0 As String = "00" : Dim x_1 As String = "00"
             Dim x_2 As String = "00" : Dim x_3 As String = "00"
             Dim x_4 As String = "00" : Dim x_5 As String = "00"
@@ -80,25 +80,25 @@ Partial Public Class Konfiguracja
             ' The checksum covers 25 bytes: the 23 frame bytes (EB, BB, 55, Ktora, then 19 zero
             ' bytes) plus two zero bytes standing where the checksum goes. The reply is checked
             ' the same way.
-            LiczbaCCITTdoPoliczenia = x_Status & x_Adres_modułu & x_Rozkaz_Dane & x_Ktora_karta & x_0 & x_1 & x_2 & x_3 & x_4 & x_5 & x_6 & x_7 & x_8 & x_9 & x_10 & x_11 & x_12 & x_13 & x_14 & x_15 & x_16 & x_17 & x_18 & x_19 & x_20
+            LiczbaCCITTdoPoliczenia = x_Nadawca & x_Odbiorca & x_Rozkaz & x_Linia & x_0 & x_1 & x_2 & x_3 & x_4 & x_5 & x_6 & x_7 & x_8 & x_9 & x_10 & x_11 & x_12 & x_13 & x_14 & x_15 & x_16 & x_17 & x_18 & x_19 & x_20
             LICZENIE_CCITT_ZALVANIX()
-            Dim x_down_CRC As String = Dec_Hex(CRC_H)
-            Dim x_up_CRC As String = Dec_Hex(CRC_L)
+            Dim x_CRC_H As String = Dec_Hex(CRC_H)
+            Dim x_CRC_L As String = Dec_Hex(CRC_L)
             Me.Refresh()
             ' Sent frame is 25 bytes: 23 data bytes, then CRC_H, then CRC_L. x_19 and x_20 are
             ' only used in the checksum input.
-            danewyslane = "" & Chr(Hex_Dec(x_Status)) & Chr(Hex_Dec(x_Adres_modułu)) & Chr(Hex_Dec(x_Rozkaz_Dane)) & Chr(Hex_Dec(x_Ktora_karta)) & Chr(Hex_Dec(x_0)) & Chr(Hex_Dec(x_1)) & Chr(Hex_Dec(x_2)) & Chr(Hex_Dec(x_3)) & Chr(Hex_Dec(x_4)) & Chr(Hex_Dec(x_5)) & Chr(Hex_Dec(x_6)) & Chr(Hex_Dec(x_7)) & Chr(Hex_Dec(x_8)) & Chr(Hex_Dec(x_9)) & Chr(Hex_Dec(x_10)) & Chr(Hex_Dec(x_11)) & Chr(Hex_Dec(x_12)) & Chr(Hex_Dec(x_13)) & Chr(Hex_Dec(x_14)) & Chr(Hex_Dec(x_15)) & Chr(Hex_Dec(x_16)) & Chr(Hex_Dec(x_17)) & Chr(Hex_Dec(x_18)) & Chr(Hex_Dec(x_down_CRC)) & Chr(Hex_Dec(x_up_CRC))
-            ipend = New System.Net.IPEndPoint(System.Net.IPAddress.Parse(AdresBR), PortBR)
+            danewyslane = "" & Chr(Hex_Dec(x_Nadawca)) & Chr(Hex_Dec(x_Odbiorca)) & Chr(Hex_Dec(x_Rozkaz)) & Chr(Hex_Dec(x_Linia)) & Chr(Hex_Dec(x_0)) & Chr(Hex_Dec(x_1)) & Chr(Hex_Dec(x_2)) & Chr(Hex_Dec(x_3)) & Chr(Hex_Dec(x_4)) & Chr(Hex_Dec(x_5)) & Chr(Hex_Dec(x_6)) & Chr(Hex_Dec(x_7)) & Chr(Hex_Dec(x_8)) & Chr(Hex_Dec(x_9)) & Chr(Hex_Dec(x_10)) & Chr(Hex_Dec(x_11)) & Chr(Hex_Dec(x_12)) & Chr(Hex_Dec(x_13)) & Chr(Hex_Dec(x_14)) & Chr(Hex_Dec(x_15)) & Chr(Hex_Dec(x_16)) & Chr(Hex_Dec(x_17)) & Chr(Hex_Dec(x_18)) & Chr(Hex_Dec(x_CRC_H)) & Chr(Hex_Dec(x_CRC_L))
+            RemoteIpEndPoint = New System.Net.IPEndPoint(System.Net.IPAddress.Parse(AdresBR), PortBR)
             ' The receiver is started before Send, so a fast reply is not missed. IsBackground
             ' keeps it from holding the process open.
-            iwu = New System.Threading.Thread(AddressOf Receivedata)
-            iwu.IsBackground = True
-            iwu.Start()
+            ReceiveThread = New System.Threading.Thread(AddressOf Receivedata)
+            ReceiveThread.IsBackground = True
+            ReceiveThread.Start()
             ' Chr and Encoding.Default both use the system ANSI code page, so on a single-byte
             ' code page each character becomes one byte 0–255.
             sendarr = System.Text.Encoding.Default.GetBytes(danewyslane)
             Przyszlo_LAN = ""
-            Client.Send(sendarr, sendarr.Length, ipend)
+            Client.Send(sendarr, sendarr.Length, RemoteIpEndPoint)
             ' Timer is seconds since midnight as a Single. Storing it in an Integer rounds it, so
             ' the wait is roughly 1.5 to 2.5 seconds.
             CzasStart = DateAndTime.Timer

@@ -19,11 +19,11 @@ Partial Public Class Konfiguracja
         Client = New UdpClient(PortBR)
         ' This stays "nie" unless every attempt fails.
         Blad_Odczytu_Danych = "nie"
-        Dim String_Data_Length As Integer, Send_String As String, RemoteIpEndPoint As IPEndPoint, ReceiveThread As Thread, Zapytanie_LAN() As Byte
-        Dim EB As String, BB As String, STN As String, POZ As String, P1 As String, P2 As String, P3 As String, P4 As String, P5 As String, P6 As String, P7 As String, P8 As String, P9 As String, P10 As String, P11 As String, P12 As String, P13 As String, P14 As String, P15 As String, P16 As String, P17 As String, P18 As String, P19 As String, CRC_H_X As String, CRC_L_X As String
+        Dim Liczba_prob As Integer, Send_String As String, RemoteIpEndPoint As IPEndPoint, ReceiveThread As Thread, Zapytanie_LAN() As Byte
+        Dim EB As String, BB As String, Rozkaz As String, Nr_linii As String, P1 As String, P2 As String, P3 As String, P4 As String, P5 As String, P6 As String, P7 As String, P8 As String, P9 As String, P10 As String, P11 As String, P12 As String, P13 As String, P14 As String, P15 As String, P16 As String, P17 As String, P18 As String, P19 As String, CRC_H_X As String, CRC_L_X As String
         ' This counts the retries left. With 4, the frame is sent at most five times, and the
         ' progress bar steps through 1, 2, 3 and 4.
-        String_Data_Length = 4
+        Liczba_prob = 4
         Tasma.Maximum = 4
         Tasma.Value = 0
 NOWE:
@@ -67,8 +67,8 @@ NOWE:
         Przyszlo_LAN = ""
         EB = "EB"
         BB = "BB"
-        STN = "61"
-        POZ = Dec_Hex(Ktora)
+        Rozkaz = "61"
+        Nr_linii = Dec_Hex(Ktora)
         P1 = "00"
         P2 = "00"
         P3 = "00"
@@ -92,12 +92,12 @@ NOWE:
         CRC_L_X = "00"
         ' The checksum is computed over the whole 25-byte frame with both CRC bytes set to "00".
         ' Those two bytes are then replaced by the results in CRC_H and CRC_L.
-        LiczbaCCITTdoPoliczenia = EB & BB & STN & POZ & P1 & P2 & P3 & P4 & P5 & P6 & P7 & P8 & P9 & P10 & P11 & P12 & P13 & P14 & P15 & P16 & P17 & P18 & P19 & CRC_H_X & CRC_L_X
+        LiczbaCCITTdoPoliczenia = EB & BB & Rozkaz & Nr_linii & P1 & P2 & P3 & P4 & P5 & P6 & P7 & P8 & P9 & P10 & P11 & P12 & P13 & P14 & P15 & P16 & P17 & P18 & P19 & CRC_H_X & CRC_L_X
         LICZENIE_CCITT_ZALVANIX()
         CRC_H_X = Dec_Hex(CRC_H)
         CRC_L_X = Dec_Hex(CRC_L)
         Me.Refresh()
-        Send_String = Chr(Hex_Dec(EB)) & Chr(Hex_Dec(BB)) & Chr(Hex_Dec(STN)) & Chr(Hex_Dec(POZ)) & Chr(Hex_Dec(P1)) & Chr(Hex_Dec(P2)) & Chr(Hex_Dec(P3)) & Chr(Hex_Dec(P4)) & Chr(Hex_Dec(P5)) & Chr(Hex_Dec(P6)) & Chr(Hex_Dec(P7)) & Chr(Hex_Dec(P8)) & Chr(Hex_Dec(P9)) & Chr(Hex_Dec(P10)) & Chr(Hex_Dec(P11)) & Chr(Hex_Dec(P12)) & Chr(Hex_Dec(P13)) & Chr(Hex_Dec(P14)) & Chr(Hex_Dec(P15)) & Chr(Hex_Dec(P16)) & Chr(Hex_Dec(P17)) & Chr(Hex_Dec(P18)) & Chr(Hex_Dec(P19)) & Chr(Hex_Dec(CRC_H_X)) & Chr(Hex_Dec(CRC_L_X))
+        Send_String = Chr(Hex_Dec(EB)) & Chr(Hex_Dec(BB)) & Chr(Hex_Dec(Rozkaz)) & Chr(Hex_Dec(Nr_linii)) & Chr(Hex_Dec(P1)) & Chr(Hex_Dec(P2)) & Chr(Hex_Dec(P3)) & Chr(Hex_Dec(P4)) & Chr(Hex_Dec(P5)) & Chr(Hex_Dec(P6)) & Chr(Hex_Dec(P7)) & Chr(Hex_Dec(P8)) & Chr(Hex_Dec(P9)) & Chr(Hex_Dec(P10)) & Chr(Hex_Dec(P11)) & Chr(Hex_Dec(P12)) & Chr(Hex_Dec(P13)) & Chr(Hex_Dec(P14)) & Chr(Hex_Dec(P15)) & Chr(Hex_Dec(P16)) & Chr(Hex_Dec(P17)) & Chr(Hex_Dec(P18)) & Chr(Hex_Dec(P19)) & Chr(Hex_Dec(CRC_H_X)) & Chr(Hex_Dec(CRC_L_X))
         RemoteIpEndPoint = New IPEndPoint(IPAddress.Parse(AdresBR), PortBR)
         ReceiveThread = New Thread(AddressOf Receivedata)
         ReceiveThread.IsBackground = True
@@ -170,21 +170,21 @@ NOWE:
                     ' "0000" in place of bytes 24 and 25.
                     LiczbaCCITTdoPoliczenia = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & "0000"
                     LICZENIE_CCITT_ZALVANIX()
-                    GoTo PLN
+                    GoTo Sprawdz_CRC
                 End If
             End If
         End While
-PLN:
+Sprawdz_CRC:
         ' Both sides come from Dec_Hex, so the text comparison matches only when the two last
         ' reply bytes equal the computed CRC_H and CRC_L.
         If Od24A & Od25A = (Dec_Hex(CRC_H) & Dec_Hex(CRC_L)) Then GoTo NAPRZOD
         ' When no retries remain, the read is marked failed ("tak"). Otherwise the code waits 500
         ' ms and rebuilds the frame.
-        If String_Data_Length = 0 Then
+        If Liczba_prob = 0 Then
             Blad_Odczytu_Danych = "tak"
         Else
-            String_Data_Length = String_Data_Length - 1
-            Tasma.Value = Tasma.Maximum - String_Data_Length
+            Liczba_prob = Liczba_prob - 1
+            Tasma.Value = Tasma.Maximum - Liczba_prob
             ' This blocks the form thread for 500 ms between attempts.
             Sleep(500)
             GoTo NOWE

@@ -19,11 +19,11 @@ Partial Public Class Konfiguracja
         ' port PortBR then reach this client.
         Client = New System.Net.Sockets.UdpClient(PortBR)
         Blad_Odczytu_Danych = "nie"
-        Dim receiveBytes() As [Byte]
-        Dim ProbaOdczytuZegara As Integer
+        Dim sendBytes() As [Byte]
+        Dim Liczba_prob As Integer
         ' With 4 retries and the zero test made before each decrement, at most 5 frames are sent
         ' before giving up.
-        ProbaOdczytuZegara = 4
+        Liczba_prob = 4
         Tasma.Maximum = 4
         Tasma.Value = 0
 EtykietaKasowanieRAM:
@@ -32,41 +32,39 @@ EtykietaKasowanieRAM:
         Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
         Przyszlo_LAN = ""
         Dim Wysylana_Ramka As String
-        Dim UDPtoSend As String
         Dim BYTE1 As String = "EB" ' Nadawca
         Dim BYTE2 As String = "BB" ' Odbiorca
         Dim BYTE3 As String = "54" ' Rozkaz
-        Dim BYTE3_DANE As String = Dec_Hex(Ktora) ' Dane rozkazu
-        Dim BYTE4_DANE As String = "00"
-        Dim BYTE5_DANE As String = "00"
-        Dim BYTE6_DANE As String = "00"
-        Dim BYTE7_DANE As String = "00"
-        Dim BYTE8_DANE As String = "00"
-        Dim BYTE9_DANE As String = "00"
-        Dim BYTE10_DANE As String = "00"
-        Dim BYTE11_DANE As String = "00"
-        Dim BYTE12_DANE As String = "00"
-        Dim BYTE13_DANE As String = "00"
-        Dim BYTE14_DANE As String = "00"
-        Dim BYTE15_DANE As String = "00"
-        Dim BYTE16_DANE As String = "00"
-        Dim BYTE17_DANE As String = "00"
-        Dim BYTE18_DANE As String = "00"
-        Dim BYTE19_DANE As String = "00"
-        Dim BYTE20_DANE As String = "00"
-        Dim BYTE21_DANE As String = "00"
-        Dim BYTE22_DANE As String = "00"
-        Dim BYTE23_DANE As String = "00"
-        Dim BYTE24_DANE As String = "00"
+        Dim BYTE4 As String = Dec_Hex(Ktora) ' Dane rozkazu
+        Dim BYTE5 As String = "00"
+        Dim BYTE6 As String = "00"
+        Dim BYTE7 As String = "00"
+        Dim BYTE8 As String = "00"
+        Dim BYTE9 As String = "00"
+        Dim BYTE10 As String = "00"
+        Dim BYTE11 As String = "00"
+        Dim BYTE12 As String = "00"
+        Dim BYTE13 As String = "00"
+        Dim BYTE14 As String = "00"
+        Dim BYTE15 As String = "00"
+        Dim BYTE16 As String = "00"
+        Dim BYTE17 As String = "00"
+        Dim BYTE18 As String = "00"
+        Dim BYTE19 As String = "00"
+        Dim BYTE20 As String = "00"
+        Dim BYTE21 As String = "00"
+        Dim BYTE22 As String = "00"
+        Dim BYTE23 As String = "00"
+        Dim BYTE24 As String = "00"
+        Dim BYTE25 As String = "00"
         ' The checksum covers all 25 frame bytes, with the two checksum slots still "00". Those
         ' slots are overwritten only after the checksum is computed.
-        LiczbaCCITTdoPoliczenia = BYTE1 + BYTE2 + BYTE3 + BYTE3_DANE + BYTE4_DANE + BYTE5_DANE + BYTE6_DANE + BYTE7_DANE + BYTE8_DANE + BYTE9_DANE + BYTE10_DANE + BYTE11_DANE + BYTE12_DANE + BYTE13_DANE + BYTE14_DANE + BYTE15_DANE + BYTE16_DANE + BYTE17_DANE + BYTE18_DANE + BYTE19_DANE + BYTE20_DANE + BYTE21_DANE + BYTE22_DANE + BYTE23_DANE + BYTE24_DANE
+        LiczbaCCITTdoPoliczenia = BYTE1 + BYTE2 + BYTE3 + BYTE4 + BYTE5 + BYTE6 + BYTE7 + BYTE8 + BYTE9 + BYTE10 + BYTE11 + BYTE12 + BYTE13 + BYTE14 + BYTE15 + BYTE16 + BYTE17 + BYTE18 + BYTE19 + BYTE20 + BYTE21 + BYTE22 + BYTE23 + BYTE24 + BYTE25
         LICZENIE_CCITT_ZALVANIX()
-        BYTE23_DANE = Dec_Hex(CRC_H) ' Dane rozkazu
-        BYTE24_DANE = Dec_Hex(CRC_L) ' Dane rozkazu
+        BYTE24 = Dec_Hex(CRC_H)
+        BYTE25 = Dec_Hex(CRC_L)
         Refresh()
-        Wysylana_Ramka = Chr(Hex_Dec(BYTE1)) + Chr(Hex_Dec(BYTE2)) + Chr(Hex_Dec(BYTE3)) + Chr(Hex_Dec(BYTE3_DANE)) + Chr(Hex_Dec(BYTE4_DANE)) + Chr(Hex_Dec(BYTE5_DANE)) + Chr(Hex_Dec(BYTE6_DANE)) + Chr(Hex_Dec(BYTE7_DANE)) + Chr(Hex_Dec(BYTE8_DANE)) + Chr(Hex_Dec(BYTE9_DANE)) + Chr(Hex_Dec(BYTE10_DANE)) + Chr(Hex_Dec(BYTE11_DANE)) + Chr(Hex_Dec(BYTE12_DANE)) + Chr(Hex_Dec(BYTE13_DANE)) + Chr(Hex_Dec(BYTE14_DANE)) + Chr(Hex_Dec(BYTE15_DANE)) + Chr(Hex_Dec(BYTE16_DANE)) + Chr(Hex_Dec(BYTE17_DANE)) + Chr(Hex_Dec(BYTE18_DANE)) + Chr(Hex_Dec(BYTE19_DANE)) + Chr(Hex_Dec(BYTE20_DANE)) + Chr(Hex_Dec(BYTE21_DANE)) + Chr(Hex_Dec(BYTE22_DANE)) + Chr(Hex_Dec(BYTE23_DANE)) + Chr(Hex_Dec(BYTE24_DANE))
-        UDPtoSend = Wysylana_Ramka
+        Wysylana_Ramka = Chr(Hex_Dec(BYTE1)) + Chr(Hex_Dec(BYTE2)) + Chr(Hex_Dec(BYTE3)) + Chr(Hex_Dec(BYTE4)) + Chr(Hex_Dec(BYTE5)) + Chr(Hex_Dec(BYTE6)) + Chr(Hex_Dec(BYTE7)) + Chr(Hex_Dec(BYTE8)) + Chr(Hex_Dec(BYTE9)) + Chr(Hex_Dec(BYTE10)) + Chr(Hex_Dec(BYTE11)) + Chr(Hex_Dec(BYTE12)) + Chr(Hex_Dec(BYTE13)) + Chr(Hex_Dec(BYTE14)) + Chr(Hex_Dec(BYTE15)) + Chr(Hex_Dec(BYTE16)) + Chr(Hex_Dec(BYTE17)) + Chr(Hex_Dec(BYTE18)) + Chr(Hex_Dec(BYTE19)) + Chr(Hex_Dec(BYTE20)) + Chr(Hex_Dec(BYTE21)) + Chr(Hex_Dec(BYTE22)) + Chr(Hex_Dec(BYTE23)) + Chr(Hex_Dec(BYTE24)) + Chr(Hex_Dec(BYTE25))
         ' Przygotowanie do wysyłania UDP
         Dim RemoteIpEndPoint As New System.Net.IPEndPoint(System.Net.IPAddress.Parse(AdresBR), PortBR)
         ' Odbieranie danych przez nowy wątek
@@ -75,14 +73,13 @@ EtykietaKasowanieRAM:
         ReceiveThread.IsBackground = True
         ReceiveThread.Start()
         ' Wysyłanie danych
-        receiveBytes = System.Text.Encoding.Default.GetBytes(UDPtoSend)
+        sendBytes = System.Text.Encoding.Default.GetBytes(Wysylana_Ramka)
         Przyszlo_LAN = "" ' Jeżeli dojdzie coś nowego na port BR to się to zapisze a na końcu sprawdzimy syntax
-        Client.Send(receiveBytes, receiveBytes.Length, RemoteIpEndPoint)
+        Client.Send(sendBytes, sendBytes.Length, RemoteIpEndPoint)
         ' Timer returns seconds since midnight as a Double, and storing it in an Integer rounds
         ' it. The wait therefore lasts between about 1.5 and 2.5 s: a start at 100.7 is stored as
         ' 101, so polling runs until 103, which is 2.3 s.
         CzasStart = DateAndTime.Timer
-ProbaZeRamka:
         While CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer + 1 > CzasStart
             ' Przyszlo_LAN is filled by the receive thread. DoEvents keeps the window responsive
             ' while this loop polls it.
@@ -152,24 +149,24 @@ ProbaZeRamka:
                 End If
             End If
         End While
-        ' The Then branch is empty, so a match falls through to DalejDalej.
+        ' The Then branch is empty, so a match falls through to Po_probach.
         If Od24A + Od25A = Dec_Hex(CRC_H) & Dec_Hex(CRC_L) Then
         Else
             ' Liczba CRC się nie zgadza cały proces od nowa
-            If ProbaOdczytuZegara = 0 Then
+            If Liczba_prob = 0 Then
                 Blad_Odczytu_Danych = "tak"
-                GoTo DalejDalej
+                GoTo Po_probach
             End If
-            ProbaOdczytuZegara = ProbaOdczytuZegara - 1
+            Liczba_prob = Liczba_prob - 1
             ' The bar shows attempts used: after the first failure it is 4 − 3 = 1, and it reaches
             ' 4 before the last send.
-            Tasma.Value = Tasma.Maximum - ProbaOdczytuZegara
+            Tasma.Value = Tasma.Maximum - Liczba_prob
             ' This blocks the window thread for 500 ms before resending.
             Sleep(500)
             GoTo EtykietaKasowanieRAM
         End If
         ' Końcówka
-DalejDalej:
+Po_probach:
         ' The bar is reset both on success and after giving up.
         Tasma.Value = 0
     End Sub

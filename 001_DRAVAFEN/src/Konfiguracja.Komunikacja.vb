@@ -176,7 +176,7 @@ Partial Public Class Konfiguracja
 
         Dim BufferWy() As Byte
         Dim ThreadOdbierania As Threading.Thread
-        Dim CzasDecymalny As Date, Licznik As Integer
+        Dim Teraz As Date, Licznik As Integer
         Dim EndPoint As System.Net.IPEndPoint
         ' Four retries follow the first attempt, so there are up to five sends. Each waits 2
         ' seconds for a reply, with 500 ms between attempts. The progress bar shows retries used.
@@ -192,55 +192,55 @@ Partial Public Class Konfiguracja
             Od1A = "" : Od2A = "" : Od3A = "" : Od4A = "" : Od5A = "" : Od6A = "" : Od7A = "" : Od8A = "" : Od9A = "" : Od10A = ""
             Od11A = "" : Od12A = "" : Od13A = "" : Od14A = "" : Od15A = "" : Od16A = "" : Od17A = "" : Od18A = "" : Od19A = "" : Od20A = ""
             Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
-            CzasDecymalny = DateTime.Now
-            Dim DS1, Sekundy, Minuty, Godziny, Dzien_m, Dzien_t, Miesiac, Rok As String
-            Dim DS3, DS4, DS5, DS6, DS7, DS8, DS9, DS10, DS11, DS12 As String
-            Dim AX1, AX2, AX3, AX4, AY1, AY2, AY3 As String
+            Teraz = DateTime.Now
+            Dim Bajt1, Sekundy, Minuty, Godziny, Dzien_m, Dzien_t, Miesiac, Rok As String
+            Dim Bajt3, Bajt4, Bajt12, Bajt13, Bajt14, Bajt15, Bajt16, Bajt17, Bajt18, Bajt19 As String
+            Dim Bajt2, Bajt20, Bajt21, Bajt22, Bajt23, Bajt24, Bajt25 As String
             Dim Ramka As String
-            DS1 = "EB"
-            AX1 = "BB"
-            DS3 = "51"
-            DS4 = Dec_Hex(Ktora)
+            Bajt1 = "EB"
+            Bajt2 = "BB"
+            Bajt3 = "51"
+            Bajt4 = Dec_Hex(Ktora)
             ' Adding 100 and keeping two characters zero-pads: minute 7 gives "107", then "07".
             ' These decimal digits then go through Hex_Dec like the hex constants. DayOfWeek
             ' counts Sunday as 0.
-            Sekundy = Mid((CzasDecymalny.Second + 100), 2, 2)
-            Minuty = Mid((CzasDecymalny.Minute + 100), 2, 2)
-            Godziny = Mid((CzasDecymalny.Hour + 100), 2, 2)
-            Dzien_t = Mid((CzasDecymalny.DayOfWeek + 100), 2, 2)
-            Dzien_m = Mid((CzasDecymalny.Day + 100), 2, 2)
-            Miesiac = Mid((CzasDecymalny.Month + 100), 2, 2)
-            Rok = Mid((CzasDecymalny.Year), 3, 2)
-            DS5 = "00"
-            DS6 = "00"
-            DS7 = "00"
-            DS8 = "00"
-            DS9 = "00"
-            DS10 = "00"
-            DS11 = "00"
-            DS12 = "00"
-            AX2 = "00"
-            AX3 = "00"
-            AX4 = "00"
-            AY1 = "00"
-            AY2 = "00"
-            AY3 = "00"
+            Sekundy = Mid((Teraz.Second + 100), 2, 2)
+            Minuty = Mid((Teraz.Minute + 100), 2, 2)
+            Godziny = Mid((Teraz.Hour + 100), 2, 2)
+            Dzien_t = Mid((Teraz.DayOfWeek + 100), 2, 2)
+            Dzien_m = Mid((Teraz.Day + 100), 2, 2)
+            Miesiac = Mid((Teraz.Month + 100), 2, 2)
+            Rok = Mid((Teraz.Year), 3, 2)
+            Bajt12 = "00"
+            Bajt13 = "00"
+            Bajt14 = "00"
+            Bajt15 = "00"
+            Bajt16 = "00"
+            Bajt17 = "00"
+            Bajt18 = "00"
+            Bajt19 = "00"
+            Bajt20 = "00"
+            Bajt21 = "00"
+            Bajt22 = "00"
+            Bajt23 = "00"
+            Bajt24 = "00"
+            Bajt25 = "00"
 
-            ' The frame is 25 bytes as hex pairs. AY2 and AY3 are still "00" here and supply the
-            ' two zero bytes the CRC needs, so they must be filled only after this call.
-            LiczbaCCITTdoPoliczenia = DS1 & AX1 & DS3 & DS4 & Sekundy & Minuty & Godziny & Dzien_t & Dzien_m & Miesiac & Rok & DS5 & DS6 & DS7
-            LiczbaCCITTdoPoliczenia = LiczbaCCITTdoPoliczenia & DS8 & DS9 & DS10 & DS11 & DS12 & AX2 & AX3 & AX4 & AY1 & AY2 & AY3
+            ' The frame is 25 bytes as hex pairs. Bajt24 and Bajt25 are still "00" here and supply
+            ' the two zero bytes the CRC needs, so they must be filled only after this call.
+            LiczbaCCITTdoPoliczenia = Bajt1 & Bajt2 & Bajt3 & Bajt4 & Sekundy & Minuty & Godziny & Dzien_t & Dzien_m & Miesiac & Rok & Bajt12 & Bajt13 & Bajt14
+            LiczbaCCITTdoPoliczenia = LiczbaCCITTdoPoliczenia & Bajt15 & Bajt16 & Bajt17 & Bajt18 & Bajt19 & Bajt20 & Bajt21 & Bajt22 & Bajt23 & Bajt24 & Bajt25
             Call LICZENIE_CCITT_ZALVANIX()
-            AY2 = Dec_Hex(CRC_H)
-            AY3 = Dec_Hex(CRC_L)
+            Bajt24 = Dec_Hex(CRC_H)
+            Bajt25 = Dec_Hex(CRC_L)
             Refresh()
 
             ' Each hex pair becomes one character, and Encoding.Default turns each back into one
             ' byte.
-            Ramka = Chr(Hex_Dec(DS1)) & Chr(Hex_Dec(AX1)) & Chr(Hex_Dec(DS3)) & Chr(Hex_Dec(DS4)) & Chr(Hex_Dec(Sekundy))
+            Ramka = Chr(Hex_Dec(Bajt1)) & Chr(Hex_Dec(Bajt2)) & Chr(Hex_Dec(Bajt3)) & Chr(Hex_Dec(Bajt4)) & Chr(Hex_Dec(Sekundy))
             Ramka = Ramka & Chr(Hex_Dec(Minuty)) & Chr(Hex_Dec(Godziny)) & Chr(Hex_Dec(Dzien_t)) & Chr(Hex_Dec(Dzien_m)) & Chr(Hex_Dec(Miesiac))
-            Ramka = Ramka & Chr(Hex_Dec(Rok)) & Chr(Hex_Dec(DS5)) & Chr(Hex_Dec(DS6)) & Chr(Hex_Dec(DS7))
-            Ramka = Ramka & Chr(Hex_Dec(DS8)) & Chr(Hex_Dec(DS9)) & Chr(Hex_Dec(DS10)) & Chr(Hex_Dec(DS11)) & Chr(Hex_Dec(DS12)) & Chr(Hex_Dec(AX2)) & Chr(Hex_Dec(AX3)) & Chr(Hex_Dec(AX4)) & Chr(Hex_Dec(AY1)) & Chr(Hex_Dec(AY2)) & Chr(Hex_Dec(AY3))
+            Ramka = Ramka & Chr(Hex_Dec(Rok)) & Chr(Hex_Dec(Bajt12)) & Chr(Hex_Dec(Bajt13)) & Chr(Hex_Dec(Bajt14))
+            Ramka = Ramka & Chr(Hex_Dec(Bajt15)) & Chr(Hex_Dec(Bajt16)) & Chr(Hex_Dec(Bajt17)) & Chr(Hex_Dec(Bajt18)) & Chr(Hex_Dec(Bajt19)) & Chr(Hex_Dec(Bajt20)) & Chr(Hex_Dec(Bajt21)) & Chr(Hex_Dec(Bajt22)) & Chr(Hex_Dec(Bajt23)) & Chr(Hex_Dec(Bajt24)) & Chr(Hex_Dec(Bajt25))
 
             ' Cleared before the receiver starts, so text from an earlier attempt is not taken as
             ' this reply.

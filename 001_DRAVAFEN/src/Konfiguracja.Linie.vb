@@ -127,7 +127,6 @@ Partial Public Class Konfiguracja
                 Tabela_Kontrolery.CurrentRow.Cells("Data").Value = Od8A & "-" & Od7A & "-20" & Od6A
                 Tabela_Kontrolery.CurrentRow.Cells("Godzina").Value = Od9A & ":" & Od10A
                 Dim rs9 As ADODB.Recordset
-                Dim ssa9 As String = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
                 rs9 = New ADODB.Recordset
                 rs9.ActiveConnection = cnbaza
                 rs9.Open(ssa, cnbaza, 3, 3)

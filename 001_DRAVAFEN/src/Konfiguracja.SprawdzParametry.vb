@@ -18,7 +18,7 @@ Partial Public Class Konfiguracja
         Tasma.Maximum = 4
         Tasma.Value = 0
 
-dasx_0:
+Proba:
         Od1 = 0 : Od2 = 0 : Od3 = 0 : Od4 = 0 : Od5 = 0 : Od6 = 0 : Od7 = 0 : Od8 = 0 : Od9 = 0 : Od10 = 0 : Od11 = 0 : Od12 = 0 : Od13 = 0
         Od14 = 0 : Od15 = 0 : Od16 = 0 : Od17 = 0 : Od18 = 0
         Od1A = "" : Od2A = "" : Od3A = "" : Od4A = "" : Od5A = "" : Od6A = "" : Od7A = "" : Od8A = "" : Od9A = "" : Od10A = "" : Od11A = "" : Od12A = "" : Od13A = ""
@@ -28,7 +28,7 @@ dasx_0:
         Przyszlo_LAN = ""
         '--------------------------------------------------------------------------------------------------------------
 
-        Dim td As System.Threading.Thread
+        Dim ReceiveThread As System.Threading.Thread
         Dim serverEndpoint As System.Net.IPEndPoint
         Dim Naglowek0 As String = "EB"
         Dim Naglowek1 As String = "BB"
@@ -69,14 +69,14 @@ dasx_0:
         ' Each hex pair becomes one character. Chr here and Encoding.Default at the send share the
         ' ANSI code page, so changing either one alters the bytes on the wire.
         Dim dane As String = Chr(Hex_Dec(Naglowek0)) & Chr(Hex_Dec(Naglowek1)) & Chr(Hex_Dec(Naglowek2)) & Chr(Hex_Dec(Naglowek3)) & Chr(Hex_Dec(NotUsed1)) & Chr(Hex_Dec(NotUsed2)) & Chr(Hex_Dec(NotUsed3)) & Chr(Hex_Dec(NotUsed4)) & Chr(Hex_Dec(NotUsed5)) & Chr(Hex_Dec(Par0_1)) & Chr(Hex_Dec(Par0_2)) & Chr(Hex_Dec(Par0_3)) & Chr(Hex_Dec(Par0_4)) & Chr(Hex_Dec(Par0_5)) & Chr(Hex_Dec(Par0_6)) & Chr(Hex_Dec(Par0_7)) & Chr(Hex_Dec(Par0_8)) & Chr(Hex_Dec(Par0_9)) & Chr(Hex_Dec(Par0_10)) & Chr(Hex_Dec(Par0_11)) & Chr(Hex_Dec(Par0_12)) & Chr(Hex_Dec(Par0_13)) & Chr(Hex_Dec(Par0_14)) & Chr(Hex_Dec(CRC_H_A)) & Chr(Hex_Dec(CRC_L_A))
-        serverEndpoint = New System.Net.IPEndPoint(System.Net.IPAddress.Parse(AdresBR), PortBR)  '_10_
+        serverEndpoint = New System.Net.IPEndPoint(System.Net.IPAddress.Parse(AdresBR), PortBR)
 
         ' The thread is started before the query goes out, so a fast reply still has a listener.
-        td = New System.Threading.Thread(AddressOf Receivedata)
-        td.IsBackground = True
-        td.Start()
+        ReceiveThread = New System.Threading.Thread(AddressOf Receivedata)
+        ReceiveThread.IsBackground = True
+        ReceiveThread.Start()
 
-        Dim byteData As Byte() = System.Text.Encoding.Default.GetBytes(dane) '_10_
+        Dim byteData As Byte() = System.Text.Encoding.Default.GetBytes(dane)
         Przyszlo_LAN = ""
         Client.Send(byteData, byteData.Length, serverEndpoint)
 
@@ -183,7 +183,7 @@ dasx_0:
             ' Blad_Odczytu_Danych stays "nie" unless the fifth try fails.
             If ile = 0 Then
                 Blad_Odczytu_Danych = "tak"
-                GoTo daszed2
+                GoTo Po_probach
             Else
                 ile = ile - 1
                 ' The bar moves one step per retry and reaches Maximum on the last one. For
@@ -192,11 +192,11 @@ dasx_0:
                 Tasma.Value = Tasma.Maximum - ile
                 ' Sleep blocks the form thread for half a second between tries.
                 Sleep(500)
-                GoTo dasx_0
+                GoTo Proba
             End If
         End If
 
-daszed2:
+Po_probach:
         Tasma.Value = 0
     End Sub
 

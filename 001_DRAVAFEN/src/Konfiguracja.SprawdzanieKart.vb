@@ -14,18 +14,15 @@ Partial Public Class Konfiguracja
         Blad_karty.Text = "0"
         Wpisywana_karta.Text = ""
         Sprawdzana_karta.Text = ""
-        Dim ADOConnection As New ADODB.Connection
-        Dim ADORecordset As New ADODB.Recordset
-        Dim Rodzaj_SQL As String = 1
 
 
-        Dim Odpowiedz_Wywetowanie_mieszkania_BD As Integer
-        Odpowiedz_Wywetowanie_mieszkania_BD = 0
+        Dim Odp_uzytkownika As Integer
+        Odp_uzytkownika = 0
 
 
-        Odpowiedz_Wywetowanie_mieszkania_BD = MsgBox(("Czy chcesz sprawdzić karty wpisane do pamięci rejestratora"), MsgBoxStyle.OkCancel, "Zalvanix")
+        Odp_uzytkownika = MsgBox(("Czy chcesz sprawdzić karty wpisane do pamięci rejestratora"), MsgBoxStyle.OkCancel, "Zalvanix")
         ' MsgBox returns 1 for OK. Cancel or closing the box leaves the check.
-        If Odpowiedz_Wywetowanie_mieszkania_BD = 1 Then
+        If Odp_uzytkownika = 1 Then
         Else
             Exit Sub
         End If
@@ -48,7 +45,7 @@ Partial Public Class Konfiguracja
 
         Blad_karty.Text = "0"
 
-        Dim Licznik_kart As String = "0"
+        Dim Licznik_kart As Integer = 0
         Err.Clear()
         FileOpen(8, "C:\Zalvanix\karty.txt", OpenMode.Input)
         If Err.Number <> 0 Then
@@ -64,12 +61,12 @@ Partial Public Class Konfiguracja
             Numer_karty = Mid(linia, 1, 8)
             informacja_2430.Text = "sprawdzanie kart"
             Sprawdzana_karta.Text = Licznik_kart
-            Licznik_kart = CDbl(Licznik_kart) + 1
+            Licznik_kart = Licznik_kart + 1
             Me.Refresh()
             If Len(Numer_karty) = 8 Then
                 Karta = Numer_karty
-                AdrLO = (CDbl(Licznik_kart) - 1) Mod 256
-                AdrHI = ((CDbl(Licznik_kart) - 1)) \ 256
+                AdrLO = (Licznik_kart - 1) Mod 256
+                AdrHI = (Licznik_kart - 1) \ 256
 
                 ' Only readers of type E3 are compared. For any other type no error is counted,
                 ' and the result reports the numbers as identical.
@@ -102,7 +99,7 @@ Partial Public Class Konfiguracja
     Private Sub X_Wpisz_na_adresie()
         On Error Resume Next
         Dim LAN_do_wysylania As String
-        Dim l_max_petli As Integer
+        Dim Liczba_prob As Integer
         Dim Tablica_bajtow() As Byte
         ' The client is rebuilt on each call, bound to the same local port number as the reader's
         ' port.
@@ -110,7 +107,7 @@ Partial Public Class Konfiguracja
         Client = New UdpClient(CInt(txt_Port.Text))
         Blad_Odczytu_Danych = "nie"
 
-        l_max_petli = 4
+        Liczba_prob = 4
         Tasma.Maximum = 4
         Tasma.Value = 0
 
@@ -171,8 +168,8 @@ Partial Public Class Konfiguracja
 
             Dim ThreadX As Threading.Thread
             Dim IP_adres As System.Net.IPEndPoint
-            Dim R1, R2, R3, R4, R5, R6, c7, c8, c9, c10, c11 As String
-            Dim RC, RL, R7, R8, R9, R10, R11, R12, R13, R15, R16 As String
+            Dim R1, R2, R3, R4, R5, R6, k4, k5, k6, k7, k8 As String
+            Dim RC, RL, R17, R18, R19, R20, R21, R22, R23, R24, R25 As String
 
             R1 = "EB" 'R1 do R4 to konfiguracja dla Windows
             R2 = "BB"
@@ -188,57 +185,57 @@ Partial Public Class Konfiguracja
                 k1 = Mid(Karta, 1, 2)
                 k2 = Mid(Karta, 3, 2)
                 k3 = Mid(Karta, 5, 2)
-                c7 = Mid(Karta, 7, 2)
-                c8 = "00"
-                c9 = "00"
-                c10 = "00"
-                c11 = "00"
+                k4 = Mid(Karta, 7, 2)
+                k5 = "00"
+                k6 = "00"
+                k7 = "00"
+                k8 = "00"
                 '15-16 na 1 bajcie RC - Rodzaj Czytnika
             Else
                 If Len(Karta) = 14 Then
                     k1 = Mid(Karta, 1, 2)
                     k2 = Mid(Karta, 3, 2)
                     k3 = Mid(Karta, 5, 2)
-                    c7 = Mid(Karta, 7, 2)
-                    c8 = Mid(Karta, 9, 2)
-                    c9 = Mid(Karta, 11, 2)
-                    c10 = Mid(Karta, 13, 2)
-                    c11 = "00"
+                    k4 = Mid(Karta, 7, 2)
+                    k5 = Mid(Karta, 9, 2)
+                    k6 = Mid(Karta, 11, 2)
+                    k7 = Mid(Karta, 13, 2)
+                    k8 = "00"
                     '15-16 na 1 bajcie RC - Rodzaj Czytnika
                 Else
                     k1 = "FF"
                     k2 = "FF"
                     k3 = "FF"
-                    c7 = "FF"
-                    c8 = "FF"
-                    c9 = "FF"
-                    c10 = "FF"
-                    c11 = "FF"
+                    k4 = "FF"
+                    k5 = "FF"
+                    k6 = "FF"
+                    k7 = "FF"
+                    k8 = "FF"
                 End If
             End If
             RC = "FF"
             RL = "FF"
-            R7 = "FF"
-            R8 = "FF"
-            R9 = "00"
-            R10 = "00"
-            R11 = "00"
-            R12 = "00"
-            R13 = "00"
-            R15 = "00"
-            R16 = "00"
+            R17 = "FF"
+            R18 = "FF"
+            R19 = "00"
+            R20 = "00"
+            R21 = "00"
+            R22 = "00"
+            R23 = "00"
+            R24 = "00"
+            R25 = "00"
 
             ' The checksum is computed over the whole 25-byte frame with 0000 standing in for the
             ' last two bytes, which then receive CRC_H and CRC_L.
-            LiczbaCCITTdoPoliczenia = R1 & R2 & R3 & R4 & R5 & R6 & k1 & k2 & k3 & c7 & c8 & c9 & c10 & c11 & RC & RL & R7 & R8 & R9 & R10 & R11 & R12 & R13 & R15 & R16
+            LiczbaCCITTdoPoliczenia = R1 & R2 & R3 & R4 & R5 & R6 & k1 & k2 & k3 & k4 & k5 & k6 & k7 & k8 & RC & RL & R17 & R18 & R19 & R20 & R21 & R22 & R23 & R24 & R25
             LICZENIE_CCITT_ZALVANIX()
 
-            R15 = Dec_Hex(CRC_H)
-            R16 = Dec_Hex(CRC_L)
+            R24 = Dec_Hex(CRC_H)
+            R25 = Dec_Hex(CRC_L)
             Me.Refresh()
             Tasma.Value = 2
 
-            LAN_do_wysylania = Chr(Hex_Dec(R1)) & Chr(Hex_Dec(R2)) & Chr(Hex_Dec(R3)) & Chr(Hex_Dec(R4)) & Chr(Hex_Dec(R5)) & Chr(Hex_Dec(R6)) & Chr(Hex_Dec(k1)) & Chr(Hex_Dec(k2)) & Chr(Hex_Dec(k3)) & Chr(Hex_Dec(c7)) & Chr(Hex_Dec(c8)) & Chr(Hex_Dec(c9)) & Chr(Hex_Dec(c10)) & Chr(Hex_Dec(c11)) & Chr(Hex_Dec(RC)) & Chr(Hex_Dec(RL)) & Chr(Hex_Dec(R7)) & Chr(Hex_Dec(R8)) & Chr(Hex_Dec(R9)) & Chr(Hex_Dec(R10)) & Chr(Hex_Dec(R11)) & Chr(Hex_Dec(R12)) & Chr(Hex_Dec(R13)) & Chr(Hex_Dec(R15)) & Chr(Hex_Dec(R16))
+            LAN_do_wysylania = Chr(Hex_Dec(R1)) & Chr(Hex_Dec(R2)) & Chr(Hex_Dec(R3)) & Chr(Hex_Dec(R4)) & Chr(Hex_Dec(R5)) & Chr(Hex_Dec(R6)) & Chr(Hex_Dec(k1)) & Chr(Hex_Dec(k2)) & Chr(Hex_Dec(k3)) & Chr(Hex_Dec(k4)) & Chr(Hex_Dec(k5)) & Chr(Hex_Dec(k6)) & Chr(Hex_Dec(k7)) & Chr(Hex_Dec(k8)) & Chr(Hex_Dec(RC)) & Chr(Hex_Dec(RL)) & Chr(Hex_Dec(R17)) & Chr(Hex_Dec(R18)) & Chr(Hex_Dec(R19)) & Chr(Hex_Dec(R20)) & Chr(Hex_Dec(R21)) & Chr(Hex_Dec(R22)) & Chr(Hex_Dec(R23)) & Chr(Hex_Dec(R24)) & Chr(Hex_Dec(R25))
 
             ' Cleared before the receive thread starts, because the wait loop below treats any
             ' text here as this attempt's reply.
@@ -327,14 +324,14 @@ Partial Public Class Konfiguracja
             If (Od24A & Od25A) = Dec_Hex(CRC_H) & Dec_Hex(CRC_L) Then
                 Exit Do
             End If
-            ' With l_max_petli starting at 4 this allows five sends in all. After the fifth
+            ' With Liczba_prob starting at 4 this allows five sends in all. After the fifth
             ' failure Blad_Odczytu_Danych is set to "tak".
-            If l_max_petli = 0 Then
+            If Liczba_prob = 0 Then
                 Blad_Odczytu_Danych = "tak"
                 Exit Do
             End If
-            l_max_petli = l_max_petli - 1
-            Tasma.Value = Tasma.Maximum - l_max_petli
+            Liczba_prob = Liczba_prob - 1
+            Tasma.Value = Tasma.Maximum - Liczba_prob
             Sleep(500)
         Loop
         Tasma.Value = 0

@@ -66,7 +66,7 @@ OdczytOdSamego_p:
 
         Dim Transmit_Receive_Thread As Thread
         Dim Server As IPEndPoint
-        Dim EB_hex, BB_hex, adres_modulu_hex, Numer_kanału_hex As String
+        Dim EB_hex, BB_hex, rozkaz_hex, Numer_kanału_hex As String
         Dim Dana1_hex, Dana2_hex, Dana3_hex, Dana4_hex, Dana5_hex, Dana6_hex, Dana7_hex, Dana8_hex, Dana9_hex, Dana10_hex As String
         Dim Dana11_hex, Dana12_hex, Dana13_hex, Dana14_hex, Dana15_hex, Dana16_hex, Dana17_hex, Dana18_hex, Dana19_hex As String
         Dim CRC_H_hex, CRC_L_hex As String
@@ -76,7 +76,7 @@ OdczytOdSamego_p:
 EB_hex = "EB"
 
 BB_hex = "BB"
-adres_modulu_hex = "50"
+rozkaz_hex = "50"
 Numer_kanału_hex = Dec_Hex(Ktora)
 
 Dana1_hex = "00"
@@ -105,7 +105,7 @@ CRC_L_hex = "00"
 
 ' The checksum covers the 23 frame bytes followed by two zero bytes in the checksum slot. CRC_H
 ' and CRC_L are read right after the call as its result.
-LiczbaCCITTdoPoliczenia = EB_hex & BB_hex & adres_modulu_hex & Numer_kanału_hex & Dana1_hex & Dana2_hex & Dana3_hex & Dana4_hex & Dana5_hex & Dana6_hex & Dana7_hex & Dana8_hex & Dana9_hex & Dana10_hex & Dana11_hex & Dana12_hex & Dana13_hex & Dana14_hex & Dana15_hex & Dana16_hex & Dana17_hex & Dana18_hex & Dana19_hex & CRC_H_hex & CRC_L_hex
+LiczbaCCITTdoPoliczenia = EB_hex & BB_hex & rozkaz_hex & Numer_kanału_hex & Dana1_hex & Dana2_hex & Dana3_hex & Dana4_hex & Dana5_hex & Dana6_hex & Dana7_hex & Dana8_hex & Dana9_hex & Dana10_hex & Dana11_hex & Dana12_hex & Dana13_hex & Dana14_hex & Dana15_hex & Dana16_hex & Dana17_hex & Dana18_hex & Dana19_hex & CRC_H_hex & CRC_L_hex
 LICZENIE_CCITT_ZALVANIX()
 
 CRC_H_hex = Dec_Hex(CRC_H)
@@ -115,7 +115,7 @@ CRC_L_hex = Dec_Hex(CRC_L)
 
 ' The frame is 25 bytes: EB, BB, 50, the channel byte, 19 zero data bytes and the two checksum
 ' bytes.
-Cos_do_wyslania = Chr(Hex_Dec(EB_hex)) & Chr(Hex_Dec(BB_hex)) & Chr(Hex_Dec(adres_modulu_hex)) & Chr(Hex_Dec(Numer_kanału_hex)) & Chr(Hex_Dec(Dana1_hex)) & Chr(Hex_Dec(Dana2_hex)) & Chr(Hex_Dec(Dana3_hex)) & Chr(Hex_Dec(Dana4_hex)) & Chr(Hex_Dec(Dana5_hex)) & Chr(Hex_Dec(Dana6_hex)) & Chr(Hex_Dec(Dana7_hex)) & Chr(Hex_Dec(Dana8_hex)) & Chr(Hex_Dec(Dana9_hex)) & Chr(Hex_Dec(Dana10_hex)) & Chr(Hex_Dec(Dana11_hex)) & Chr(Hex_Dec(Dana12_hex)) & Chr(Hex_Dec(Dana13_hex)) & Chr(Hex_Dec(Dana14_hex)) & Chr(Hex_Dec(Dana15_hex)) & Chr(Hex_Dec(Dana16_hex)) & Chr(Hex_Dec(Dana17_hex)) & Chr(Hex_Dec(Dana18_hex)) & Chr(Hex_Dec(Dana19_hex)) & Chr(Hex_Dec(CRC_H_hex)) & Chr(Hex_Dec(CRC_L_hex))
+Cos_do_wyslania = Chr(Hex_Dec(EB_hex)) & Chr(Hex_Dec(BB_hex)) & Chr(Hex_Dec(rozkaz_hex)) & Chr(Hex_Dec(Numer_kanału_hex)) & Chr(Hex_Dec(Dana1_hex)) & Chr(Hex_Dec(Dana2_hex)) & Chr(Hex_Dec(Dana3_hex)) & Chr(Hex_Dec(Dana4_hex)) & Chr(Hex_Dec(Dana5_hex)) & Chr(Hex_Dec(Dana6_hex)) & Chr(Hex_Dec(Dana7_hex)) & Chr(Hex_Dec(Dana8_hex)) & Chr(Hex_Dec(Dana9_hex)) & Chr(Hex_Dec(Dana10_hex)) & Chr(Hex_Dec(Dana11_hex)) & Chr(Hex_Dec(Dana12_hex)) & Chr(Hex_Dec(Dana13_hex)) & Chr(Hex_Dec(Dana14_hex)) & Chr(Hex_Dec(Dana15_hex)) & Chr(Hex_Dec(Dana16_hex)) & Chr(Hex_Dec(Dana17_hex)) & Chr(Hex_Dec(Dana18_hex)) & Chr(Hex_Dec(Dana19_hex)) & Chr(Hex_Dec(CRC_H_hex)) & Chr(Hex_Dec(CRC_L_hex))
 
         Server = New IPEndPoint(IPAddress.Parse(AdresBR), PortBR)
 

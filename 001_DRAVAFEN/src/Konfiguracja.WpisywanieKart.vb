@@ -139,19 +139,18 @@ Partial Public Class Konfiguracja
         Sprawdzana_karta.Text = ""
 
         Dim Znak As String
-        Dim TECZKA As Integer
+        Dim Odp_uzytkownika As Integer
         Dim i As Integer
-        Dim wpisywany_KOD As String
-        Dim Linia As String
+        Dim Nr_wiersza As String
         Dim Wiersz As String
         Dim Pole As String
 
-        Linia = 1
-        TECZKA = 0
+        Nr_wiersza = 1
+        Odp_uzytkownika = 0
 
-        TECZKA = MsgBox("Czy chcesz wpisać karty do rejestratora DS-2430", MsgBoxStyle.OkCancel, "Zalvanix")
+        Odp_uzytkownika = MsgBox("Czy chcesz wpisać karty do rejestratora DS-2430", MsgBoxStyle.OkCancel, "Zalvanix")
         ' MsgBox returns 1 for OK; anything else cancels.
-        If TECZKA = 1 Then
+        If Odp_uzytkownika = 1 Then
         Else
             Exit Sub
         End If
@@ -176,7 +175,7 @@ Partial Public Class Konfiguracja
         informacja_2430.Text = "sprawdzanie pliku karty"
 
         FileOpen(6, Zmienne_publiczne.FolderPlikow + "\karty.txt", OpenMode.Input)
-        Linia = 0
+        Nr_wiersza = 0
         Do While True
             ' Clearing Wiersz matters: at end of file Input fails silently under On Error Resume
             ' Next, leaves the field empty, and the length test then ends the loop instead of
@@ -188,22 +187,21 @@ Partial Public Class Konfiguracja
             ramka_programowanie_2430.Visible = True
             informacja_2430.Text = "sprawdzanie pliku karty"
 
-            Sprawdzana_karta.Text = Linia
-            Linia = Linia + 1
+            Sprawdzana_karta.Text = Nr_wiersza
+            Nr_wiersza = Nr_wiersza + 1
             Refresh()
-            wpisywany_KOD = Pole
             ' A line shorter than eight characters ends validation without an error; characters
             ' after the eighth, such as an employee code, are ignored.
-            If Len(wpisywany_KOD) = 8 Then
+            If Len(Pole) = 8 Then
                 For i = 1 To 8
-                    Znak = Mid(wpisywany_KOD, i, 1)
+                    Znak = Mid(Pole, i, 1)
                     ' Only digits and uppercase A-F pass; lowercase hex is rejected.
                     If Znak = "0" Or Znak = "1" Or Znak = "2" Or Znak = "3" Or Znak = "4" Or Znak = "5" Or Znak = "6" Or Znak = "7" Or Znak = "8" Or Znak = "9" Or Znak = "A" Or Znak = "B" Or Znak = "C" Or Znak = "D" Or Znak = "E" Or Znak = "F" Then
                         'OK
                     Else
-                        MsgBox("Karta " + Linia + " - niedozwolony znak", MsgBoxStyle.OkOnly)
+                        MsgBox("Karta " + Nr_wiersza + " - niedozwolony znak", MsgBoxStyle.OkOnly)
                         ' A non-empty Blad_karty stops the write pass.
-                        Blad_karty.Text = Linia
+                        Blad_karty.Text = Nr_wiersza
                         GoTo Wyjscie
                     End If
                 Next i
@@ -222,9 +220,9 @@ Wyjscie:
         End If
 
         Sleep(300)
-        Linia = 0
+        Nr_wiersza = 0
         FileOpen(2, "C:\Zalvanix\karty.txt", OpenMode.Input)
-        Linia = 0
+        Nr_wiersza = 0
         Do While True
             ' Reset before each read so an end-of-file Input failure yields an empty field and
             ' ends the write loop.
@@ -234,8 +232,8 @@ Wyjscie:
             Pole1 = Mid(Wiersz, 1, 8)
 
             informacja_2430.Text = "wpisywanie kart"
-            Wpisywana_karta.Text = Linia
-            Linia = Linia + 1
+            Wpisywana_karta.Text = Nr_wiersza
+            Nr_wiersza = Nr_wiersza + 1
             Refresh()
 
             If Len(Pole1) = 8 Then
@@ -244,8 +242,8 @@ Wyjscie:
                 Karta = Pole1
                 ' Zero-based card index split into low and high address bytes, e.g. index 299
                 ' gives AdrLO 43 and AdrHI 1 (299 = 1*256 + 43).
-                AdrLO = (Linia - 1) Mod 256
-                AdrHI = (Linia - 1) \ 256
+                AdrLO = (Nr_wiersza - 1) Mod 256
+                AdrHI = (Nr_wiersza - 1) \ 256
 
                 ' When TypBR is not "E3", the loop still walks the file and shows progress but
                 ' writes nothing.
@@ -254,7 +252,7 @@ Wyjscie:
 
                     ' The write stops at the first card whose write sets the flag to "tak".
                     If Blad_Odczytu_Danych = "tak" Then
-                        MsgBox("błąd wpisywania - wiersz: " + CStr(Linia), MsgBoxStyle.Critical, "Zalvanix")
+                        MsgBox("błąd wpisywania - wiersz: " + CStr(Nr_wiersza), MsgBoxStyle.Critical, "Zalvanix")
                         Exit Do
                     End If
 

@@ -27,12 +27,12 @@ Partial Public Class Konfiguracja
 
         Blad_Odczytu_Danych = "nie"
 
-        Dim buff As [Byte]() 'var BufferD? s³u¿y do wysy³ania komunikatów
+        Dim buff As [Byte]() 'służy do wysyłania komunikatów
         Dim i As Integer = 4
         Tasma.Maximum = 4
         Tasma.Value = 0
 
-        Do 'DO
+        Do
             Od1 = 0
             Od2 = 0
             Od3 = 0
@@ -72,8 +72,8 @@ Partial Public Class Konfiguracja
             Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
             Przyszlo_LAN = ""
 
-            Dim sye As String
-            Dim reci As Thread  'wysylanie i odbior LAN
+            Dim Ramka As String
+            Dim ReceiveThread As Thread  'wysylanie i odbior LAN
             Dim server As IPEndPoint  'wysylanie i odbior LAN
 
             Dim Preambula As String = "EB"
@@ -118,18 +118,18 @@ Partial Public Class Konfiguracja
 
             Me.Refresh()
 
-            sye = Chr(Hex_Dec(Preambula)) & Chr(Hex_Dec(Startword)) & Chr(Hex_Dec(NrKomunikatuA)) & Chr(Hex_Dec(ParametrIJA)) & Chr(Hex_Dec(ParametrR1A)) & Chr(Hex_Dec(ParametrR2A)) & Chr(Hex_Dec(ParametrR3A)) & Chr(Hex_Dec(ParametrR4A)) & Chr(Hex_Dec(ParametrMW)) & Chr(Hex_Dec(Parametr1A)) & Chr(Hex_Dec(Parametr2A)) & Chr(Hex_Dec(Parametr3A)) & Chr(Hex_Dec(Parametr4A)) & Chr(Hex_Dec(Parametr5A)) & Chr(Hex_Dec(Parametr6A)) & Chr(Hex_Dec(Parametr7A)) & Chr(Hex_Dec(Parametr8A)) & Chr(Hex_Dec(Parametr9A)) & Chr(Hex_Dec(Parametr10A)) & Chr(Hex_Dec(Parametr11A)) & Chr(Hex_Dec(Parametr12A)) & Chr(Hex_Dec(Parametr13A)) & Chr(Hex_Dec(Parametr14A)) & Chr(Hex_Dec(CRC1)) & Chr(Hex_Dec(CRC2))
+            Ramka = Chr(Hex_Dec(Preambula)) & Chr(Hex_Dec(Startword)) & Chr(Hex_Dec(NrKomunikatuA)) & Chr(Hex_Dec(ParametrIJA)) & Chr(Hex_Dec(ParametrR1A)) & Chr(Hex_Dec(ParametrR2A)) & Chr(Hex_Dec(ParametrR3A)) & Chr(Hex_Dec(ParametrR4A)) & Chr(Hex_Dec(ParametrMW)) & Chr(Hex_Dec(Parametr1A)) & Chr(Hex_Dec(Parametr2A)) & Chr(Hex_Dec(Parametr3A)) & Chr(Hex_Dec(Parametr4A)) & Chr(Hex_Dec(Parametr5A)) & Chr(Hex_Dec(Parametr6A)) & Chr(Hex_Dec(Parametr7A)) & Chr(Hex_Dec(Parametr8A)) & Chr(Hex_Dec(Parametr9A)) & Chr(Hex_Dec(Parametr10A)) & Chr(Hex_Dec(Parametr11A)) & Chr(Hex_Dec(Parametr12A)) & Chr(Hex_Dec(Parametr13A)) & Chr(Hex_Dec(Parametr14A)) & Chr(Hex_Dec(CRC1)) & Chr(Hex_Dec(CRC2))
 
             server = New IPEndPoint(IPAddress.Parse(AdresBR), PortBR)
-            reci = New Thread(AddressOf Receivedata)
+            ReceiveThread = New Thread(AddressOf Receivedata)
             ' Background, so a receiver still blocked does not keep the process alive after the
             ' form closes. A new receive thread is started on every attempt.
-            reci.IsBackground = True
-            reci.Start()
+            ReceiveThread.IsBackground = True
+            ReceiveThread.Start()
 
             ' Chr maps each value to a character and Encoding.Default turns it back into a byte.
             ' Values above 7F keep their byte only when the ANSI code page maps them one to one.
-            buff = System.Text.Encoding.Default.GetBytes(sye)
+            buff = System.Text.Encoding.Default.GetBytes(Ramka)
             Przyszlo_LAN = ""
             Client.Send(buff, buff.Length, server)
 
@@ -226,7 +226,7 @@ Partial Public Class Konfiguracja
             ' Blocks the form's thread for half a second between attempts.
             Sleep(500)
 
-        Loop 'DO
+        Loop
 
         Tasma.Value = 0
 
@@ -240,12 +240,12 @@ Partial Public Class Konfiguracja
 
         On Error Resume Next
 
-        Dim DataInOutAsii As String
-        DataInOutAsii = Hex(Znak)
-        If Len(DataInOutAsii) < 2 Then
-            DataInOutAsii = "0" & DataInOutAsii
+        Dim Wynik As String
+        Wynik = Hex(Znak)
+        If Len(Wynik) < 2 Then
+            Wynik = "0" & Wynik
         End If
-        Return DataInOutAsii
+        Return Wynik
 
     End Function
 
@@ -258,70 +258,70 @@ Partial Public Class Konfiguracja
 
         On Error Resume Next
 
-        Dim ZnakCale As Int16
-        Dim ZnakCale0 As String
-        Dim ZnakCale2 As String
+        Dim Wynik As Int16
+        Dim Cyfra1 As String
+        Dim Cyfra2 As String
 
-        ZnakCale = 0
+        Wynik = 0
         If (Len(Znak) > 1) Then
-            ZnakCale0 = Mid(Znak, 1, 1)
+            Cyfra1 = Mid(Znak, 1, 1)
 
-            If ZnakCale0 = "A" Then
-                ZnakCale0 = "10"
-            ElseIf ZnakCale0 = "B" Then
-                ZnakCale0 = "11"
-            ElseIf ZnakCale0 = "C" Then
-                ZnakCale0 = "12"
-            ElseIf ZnakCale0 = "D" Then
-                ZnakCale0 = "13"
-            ElseIf ZnakCale0 = "E" Then
-                ZnakCale0 = "14"
-            ElseIf ZnakCale0 = "F" Then
-                ZnakCale0 = "15"
+            If Cyfra1 = "A" Then
+                Cyfra1 = "10"
+            ElseIf Cyfra1 = "B" Then
+                Cyfra1 = "11"
+            ElseIf Cyfra1 = "C" Then
+                Cyfra1 = "12"
+            ElseIf Cyfra1 = "D" Then
+                Cyfra1 = "13"
+            ElseIf Cyfra1 = "E" Then
+                Cyfra1 = "14"
+            ElseIf Cyfra1 = "F" Then
+                Cyfra1 = "15"
             End If
 
-            ZnakCale2 = Mid(Znak, 2, 1)
+            Cyfra2 = Mid(Znak, 2, 1)
 
-            If ZnakCale2 = "A" Then
-                ZnakCale2 = "10"
-            ElseIf ZnakCale2 = "B" Then
-                ZnakCale2 = "11"
-            ElseIf ZnakCale2 = "C" Then
-                ZnakCale2 = "12"
-            ElseIf ZnakCale2 = "D" Then
-                ZnakCale2 = "13"
-            ElseIf ZnakCale2 = "E" Then
-                ZnakCale2 = "14"
-            ElseIf ZnakCale2 = "F" Then
-                ZnakCale2 = "15"
+            If Cyfra2 = "A" Then
+                Cyfra2 = "10"
+            ElseIf Cyfra2 = "B" Then
+                Cyfra2 = "11"
+            ElseIf Cyfra2 = "C" Then
+                Cyfra2 = "12"
+            ElseIf Cyfra2 = "D" Then
+                Cyfra2 = "13"
+            ElseIf Cyfra2 = "E" Then
+                Cyfra2 = "14"
+            ElseIf Cyfra2 = "F" Then
+                Cyfra2 = "15"
             End If
 
 
-            ZnakCale = CDbl(ZnakCale0) * 16 + CDbl(ZnakCale2)
+            Wynik = CDbl(Cyfra1) * 16 + CDbl(Cyfra2)
         ElseIf Len(Znak) = 1 Then
 
-            ZnakCale2 = Znak
-            If ZnakCale2 = "A" Then
-                ZnakCale2 = "10"
-            ElseIf ZnakCale2 = "B" Then
-                ZnakCale2 = "11"
-            ElseIf ZnakCale2 = "C" Then
-                ZnakCale2 = "12"
-            ElseIf ZnakCale2 = "D" Then
-                ZnakCale2 = "13"
-            ElseIf ZnakCale2 = "E" Then
-                ZnakCale2 = "14"
-            ElseIf ZnakCale2 = "F" Then
-                ZnakCale2 = "15"
+            Cyfra2 = Znak
+            If Cyfra2 = "A" Then
+                Cyfra2 = "10"
+            ElseIf Cyfra2 = "B" Then
+                Cyfra2 = "11"
+            ElseIf Cyfra2 = "C" Then
+                Cyfra2 = "12"
+            ElseIf Cyfra2 = "D" Then
+                Cyfra2 = "13"
+            ElseIf Cyfra2 = "E" Then
+                Cyfra2 = "14"
+            ElseIf Cyfra2 = "F" Then
+                Cyfra2 = "15"
             End If
 
-            ZnakCale = CShort(ZnakCale2)
+            Wynik = CShort(Cyfra2)
         ElseIf Len(Znak) = 0 Then
 
-            ZnakCale = 0
+            Wynik = 0
 
         End If
-        Return ZnakCale
+        Return Wynik
 
     End Function
 
