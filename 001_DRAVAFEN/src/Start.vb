@@ -70,7 +70,6 @@ Public Class Start
 
         Dim conn_baza As Connection
         conn_baza = New ConnectionClass()
-        conn_baza = New ConnectionClass
         conn_baza.Open(string_bazy)
         Dim conn_baza_open As Integer = conn_baza.State
         ' State 0 (adStateClosed) here means Open failed, for example because the file is missing
@@ -101,9 +100,9 @@ Public Class Start
             ' Fields("Odczyt") raises an error when the column is missing, so the assignment is
             ' skipped and the variable stays Nothing. That differs from "Odczyt" and triggers the
             ' ALTER TABLE.
-            Dim Ustawienie_wszystkie As String = conn_baza_gate.Fields("Odczyt").Name
+            Dim Nazwa_pola As String = conn_baza_gate.Fields("Odczyt").Name
 
-            If Not Ustawienie_wszystkie = "Odczyt" Then
+            If Not Nazwa_pola = "Odczyt" Then
                 conn_baza_gate.Close()
                 conn_baza.Execute("ALTER TABLE gate ADD Odczyt NVarChar(20) NULL")
                 conn_baza_gate.Open("gate", conn_baza, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
@@ -223,9 +222,8 @@ Public Class Start
         On Error Resume Next
 
         tasma_odczyt_danych.Value = tasma_odczyt_danych.Value + 1
-        ' Subtraction binds tighter than &, so "10" is converted to a number first. At Value 2 the
-        ' label reads "8 sek".
-        txtAutomatyczne.Text = "zdarzenia zostaną odczytane za: " & "10" - tasma_odczyt_danych.Value & " sek"
+        ' Subtraction binds tighter than &, so at Value 2 the label reads "8 sek".
+        txtAutomatyczne.Text = "zdarzenia zostaną odczytane za: " & 10 - tasma_odczyt_danych.Value & " sek"
         ' The timer is disabled before the dialog opens, so the tick can't fire again while the
         ' window is modal.
         If tasma_odczyt_danych.Value = 10 Then

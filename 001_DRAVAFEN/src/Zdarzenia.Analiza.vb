@@ -10,12 +10,12 @@ Partial Public Class Zdarzenia
         On Error Resume Next
 
         Dim test_rekordu As String
-        Dim pobranie_nr As Integer
+        Dim ilosc_rekordow As Integer
         Dim polaczenie As ADODB.Connection
         Dim rek As ADODB.Recordset
         Dim odczyt As String
 
-        pobranie_nr = 0
+        ilosc_rekordow = 0
         FileOpen(5, FolderPlikow & "\tmp.txt", OpenMode.Input)
         Do
             odczyt = String.Empty
@@ -23,7 +23,7 @@ Partial Public Class Zdarzenia
             ' Both passes stop at the first read of 10 characters or fewer, so the counts match
             ' and Tasma.Value never passes Maximum.
             If Len(odczyt) > 10 Then
-                pobranie_nr = pobranie_nr + 1
+                ilosc_rekordow = ilosc_rekordow + 1
             Else
                 Exit Do
             End If
@@ -31,14 +31,14 @@ Partial Public Class Zdarzenia
         FileClose(5)
 
         ' With nothing to process, the frame stays hidden and no connection is opened.
-        If pobranie_nr = 0 Then Exit Sub
+        If ilosc_rekordow = 0 Then Exit Sub
 
         Ramka_analiza.Visible = True
-        Ile_do_analizy.Text = CStr(pobranie_nr)
+        Ile_do_analizy.Text = CStr(ilosc_rekordow)
         Rekord_analizowany.Text = ""
         Me.Refresh()
         Tasma.Minimum = 0
-        Tasma.Maximum = pobranie_nr
+        Tasma.Maximum = ilosc_rekordow
         Tasma.Value = 0
 
         Dim zapis_sciezka As String
@@ -46,13 +46,13 @@ Partial Public Class Zdarzenia
         polaczenie = New Connection()
         polaczenie.Open(string_bazy)
 
-        Dim nr_bramki As Integer
+        Dim nr_rekordu As Integer
 
         FileOpen(6, FolderPlikow & "\tmp.txt", OpenMode.Input)
-        nr_bramki = 0
+        nr_rekordu = 0
         Do
-            Rekord_analizowany.Text = CStr(nr_bramki)
-            nr_bramki = nr_bramki + 1
+            Rekord_analizowany.Text = CStr(nr_rekordu)
+            nr_rekordu = nr_rekordu + 1
             Rekord_analizowany.Refresh()
             Rekord_POBRANY = String.Empty
             Input(6, Rekord_POBRANY)

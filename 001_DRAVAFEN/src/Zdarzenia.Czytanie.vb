@@ -271,7 +271,7 @@ Koniec_Analizy:
         ' The scan starts at Num 0 and moves up by one. It stops at the first Num that does not
         ' return exactly one row, so a gap or a duplicate Num ends the whole run.
         Ktora = 0
-        Dim czy_poprawny_rekord As String = "NIE"
+        Dim koniec_listy As String = "NIE"
 Sprawdz_nastepna:
         Blad_Odczytu_Danych = "nie"
         ' This wait of 500 ms runs before every unit.
@@ -350,7 +350,7 @@ Sprawdz_nastepna:
             RodzajGS = rs.Fields("HI").Value
      
         Else
-            czy_poprawny_rekord = "TAK"
+            koniec_listy = "TAK"
 
         End If
 
@@ -359,7 +359,7 @@ Sprawdz_nastepna:
 
         ' The end check comes after rs and cn are closed, so the last connection is still
         ' released.
-        If czy_poprawny_rekord = "TAK" Then GoTo Odczytana_wszystkie
+        If koniec_listy = "TAK" Then GoTo Odczytana_wszystkie
         Sleep(500)
 
 
@@ -485,14 +485,14 @@ Oblicz_ilosc_zdarzen1:
                 Tabela_Kontrolery.Rows(Ktora).Cells("Status").Value = "OK"
                 Tabela_Kontrolery.Rows(Ktora).Cells("Data").Value = Od8A & "-" & Od7A & "-" & "20" & Od6A
                 Tabela_Kontrolery.Rows(Ktora).Cells("Godzina").Value = Od9A & ":" & Od10A
-                Dim sumaaa As Integer
+                Dim IloscZajeta As Integer
 
-                sumaaa = 0
-                sumaaa = CInt((Od12 * 256 * 256 + Od13 * 256 + Od14) / 16)
+                IloscZajeta = 0
+                IloscZajeta = CInt((Od12 * 256 * 256 + Od13 * 256 + Od14) / 16)
 
-                Tabela_Kontrolery.Rows(Ktora).Cells("Zdarzen").Value = sumaaa
-                Tabela_Kontrolery.Rows(Ktora).Cells("Zdarzen").Value = CStr(sumaaa)
-                Tabela_Kontrolery.Rows(Ktora).Cells("Zajeta").Value = (sumaaa * 100) \ 8192 & " %"
+                Tabela_Kontrolery.Rows(Ktora).Cells("Zdarzen").Value = IloscZajeta
+                Tabela_Kontrolery.Rows(Ktora).Cells("Zdarzen").Value = CStr(IloscZajeta)
+                Tabela_Kontrolery.Rows(Ktora).Cells("Zajeta").Value = (IloscZajeta * 100) \ 8192 & " %"
             Else
                 Tabela_Kontrolery.Rows(Ktora).Cells("Status").Value = "ERR"
                 Tabela_Kontrolery.Rows(Ktora).Cells("Data").Value = ""

@@ -8,19 +8,16 @@ Partial Public Class Zdarzenia
     ''' Blad_Odczytu_Danych to "tak" after the retries run out.
     ''' </summary>
     Private Sub X_Czytanie_linii_RAM()
-        Dim Dane As String
-        Dim Dana As Short
         ' Any runtime error skips only the failing statement, so the method keeps running.
         On Error Resume Next
         Client.Close()
         Client = New System.Net.Sockets.UdpClient(PortBR)
-        Dim T2 As System.Threading.Thread
+        Dim ReceiveThread As System.Threading.Thread
         Tasma.Maximum = 21
         Tasma.Value = 0
         Dim Odczytane As Short = 0
-        Dana = 20
         Blad_Odczytu_Danych = "nie"
-        Dim jjj As Integer = 20
+        Dim Liczba_prob As Integer = 20
         Tasma.Value = 0
 
         ' The address starts from zero on every call.
@@ -104,22 +101,21 @@ Partial Public Class Zdarzenia
         ' CRC_H and CRC_L; reversing this changes the checksum sent.
         LiczbaCCITTdoPoliczenia = s1 + s2 + s3 + s4 + s5 + s6 + s7 + s8 + s9 + s10 + s11 + s12 + s13 + s14 + s15 + s16 + s17 + s18 + s19 + s20 + s21 + s22 + s23 + S24 + S25
         LICZENIE_CCITT_ELARM()
-        S24 = (Dec_Hex(CRC_H))
-        S25 = (Dec_Hex(CRC_L))
+        S24 = Dec_Hex(CRC_H)
+        S25 = Dec_Hex(CRC_L)
 
         Refresh()
         Dim Wysylanie2 As String = Chr(Hex_Dec(s1)) + Chr(Hex_Dec(s2)) + Chr(Hex_Dec(s3)) + Chr(Hex_Dec(s4)) + Chr(Hex_Dec(s5)) + Chr(Hex_Dec(s6)) + Chr(Hex_Dec(s7)) + Chr(Hex_Dec(s8)) + Chr(Hex_Dec(s9)) + Chr(Hex_Dec(s10)) + Chr(Hex_Dec(s11)) + Chr(Hex_Dec(s12)) + Chr(Hex_Dec(s13)) + Chr(Hex_Dec(s14)) + Chr(Hex_Dec(s15)) + Chr(Hex_Dec(s16)) + Chr(Hex_Dec(s17)) + Chr(Hex_Dec(s18)) + Chr(Hex_Dec(s19)) + Chr(Hex_Dec(s20)) + Chr(Hex_Dec(s21)) + Chr(Hex_Dec(s22)) + Chr(Hex_Dec(s23)) + Chr(Hex_Dec(S24)) + Chr(Hex_Dec(S25))
 
         Dim EndP As New Net.IPEndPoint(Net.IPAddress.Parse(AdresBR), PortBR)
 
-        T2 = New System.Threading.Thread(AddressOf Receivedata)
+        ReceiveThread = New System.Threading.Thread(AddressOf Receivedata)
 
-        T2.IsBackground = True
-        T2.Start()
+        ReceiveThread.IsBackground = True
+        ReceiveThread.Start()
         Dim buff As Byte()
-        Dane = Wysylanie2
         ' Encoding.Default turns each Chr value back into one byte through the system code page.
-        buff = System.Text.Encoding.Default.GetBytes(Dane)
+        buff = System.Text.Encoding.Default.GetBytes(Wysylanie2)
         ' Cleared before sending, so that only the reply to this request is parsed.
         Przyszlo_LAN = ""
         Client.Send(buff, buff.Length, EndP)
@@ -194,13 +190,13 @@ Partial Public Class Zdarzenia
 
         If (Od24A + Od25A = Dec_Hex(CRC_H) & Dec_Hex(CRC_L)) Then
             ' The retries count for each record on its own.
-            jjj = 20
+            Liczba_prob = 20
         Else
-            If jjj <> 0 Then
-                jjj = jjj - 1
-                ' Progress shows the attempts used: after the first failure jjj is 19, so the bar
-                ' is at 2 of 21.
-                Tasma.Value = Tasma.Maximum - jjj
+            If Liczba_prob <> 0 Then
+                Liczba_prob = Liczba_prob - 1
+                ' Progress shows the attempts used: after the first failure Liczba_prob is 19, so the
+                ' bar is at 2 of 21.
+                Tasma.Value = Tasma.Maximum - Liczba_prob
 
                 Sleep(1000)
                 GoTo 20

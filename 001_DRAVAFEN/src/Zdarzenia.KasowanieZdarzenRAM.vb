@@ -67,68 +67,67 @@ Partial Public Class Zdarzenia
 
         Przyszlo_LAN = ""
 
-        Dim Naaa2 = "EB"
-        Dim Naaaa = "BB"
-        Dim Licznik As String = "54"
-        Dim Adres_VIP As String = Dec_Hex(Ktora)
-        Dim Naaaa4 = "00"
-        Dim Naaaa5 = "00"
-        Dim Naaaa6 = "00"
-        Dim Naaaa7 = "00"
-        Dim Naaaa8 = "00"
-        Dim Naaaa9 = "00"
-        Dim Naaaa10 = "00"
-        Dim Naaaa11 = "00"
-        Dim Naaaa12 = "00"
-        Dim Naaaa13 = "00"
-        Dim Naaaa14 = "00"
-        Dim Naaaa15 = "00"
-        Dim Naaaa16 = "00"
-        Dim Naaaa17 = "00"
-        Dim Naaaa18 = "00"
-        Dim Naaaa19 = "00"
-        Dim Naaaa20 = "00"
-        Dim Naaaa21 = "00"
-        Dim Naaaa22 = "00"
-        Dim Naaaa24 = "00"
-        Dim Naaaa25 = "00"
+        Dim Bajt1 = "EB"
+        Dim Bajt2 = "BB"
+        Dim Bajt3 As String = "54"
+        Dim Bajt4 As String = Dec_Hex(Ktora)
+        Dim Bajt5 = "00"
+        Dim Bajt6 = "00"
+        Dim Bajt7 = "00"
+        Dim Bajt8 = "00"
+        Dim Bajt9 = "00"
+        Dim Bajt10 = "00"
+        Dim Bajt11 = "00"
+        Dim Bajt12 = "00"
+        Dim Bajt13 = "00"
+        Dim Bajt14 = "00"
+        Dim Bajt15 = "00"
+        Dim Bajt16 = "00"
+        Dim Bajt17 = "00"
+        Dim Bajt18 = "00"
+        Dim Bajt19 = "00"
+        Dim Bajt20 = "00"
+        Dim Bajt21 = "00"
+        Dim Bajt22 = "00"
+        Dim Bajt23 = "00"
+        Dim Bajt24 = "00"
+        Dim Bajt25 = "00"
 
         ''patrz moduł Funkcje dla BR
-        LiczbaCCITTdoPoliczenia = Naaa2 + Naaaa + Licznik + Adres_VIP + Naaaa4 + Naaaa5 + Naaaa6 + Naaaa7 + Naaaa8 + Naaaa9 + Naaaa10 + Naaaa11 + Naaaa12 + Naaaa13 + Naaaa14 + Naaaa15 + Naaaa16 + Naaaa17 + Naaaa18 + Naaaa19 + Naaaa20 + Naaaa21 + Naaaa22 + Naaaa24 + Naaaa25
+        LiczbaCCITTdoPoliczenia = Bajt1 + Bajt2 + Bajt3 + Bajt4 + Bajt5 + Bajt6 + Bajt7 + Bajt8 + Bajt9 + Bajt10 + Bajt11 + Bajt12 + Bajt13 + Bajt14 + Bajt15 + Bajt16 + Bajt17 + Bajt18 + Bajt19 + Bajt20 + Bajt21 + Bajt22 + Bajt23 + Bajt24 + Bajt25
         ' The checksum covers all 25 fields while the last two are still 00. Then CRC_H and CRC_L
         ' fill those two slots.
         LICZENIE_CCITT_ELARM()
-        Naaaa24 = Dec_Hex(CRC_H)
-        Naaaa25 = Dec_Hex(CRC_L)
+        Bajt24 = Dec_Hex(CRC_H)
+        Bajt25 = Dec_Hex(CRC_L)
 
         Me.Refresh()
-        ' Each hex field becomes one character, giving a 25-byte frame. No field is named Naaaa23,
-        ' so Naaaa4 is byte 5, and Naaaa24 and Naaaa25 are bytes 24 and 25.
-        Dim Polecenie_Do_Wyslania As String = Chr(Hex_Dec(Naaa2)) + _
-                                              Chr(Hex_Dec(Naaaa)) + _
-                                              Chr(Hex_Dec(Licznik)) + _
-                                              Chr(Hex_Dec(Adres_VIP)) + _
-                                              Chr(Hex_Dec(Naaaa4)) + _
-                                              Chr(Hex_Dec(Naaaa5)) + _
-                                              Chr(Hex_Dec(Naaaa6)) + _
-                                              Chr(Hex_Dec(Naaaa7)) + _
-                                              Chr(Hex_Dec(Naaaa8)) + _
-                                              Chr(Hex_Dec(Naaaa9)) + _
-                                              Chr(Hex_Dec(Naaaa10)) + _
-                                              Chr(Hex_Dec(Naaaa11)) + _
-                                              Chr(Hex_Dec(Naaaa12)) + _
-                                              Chr(Hex_Dec(Naaaa13)) + _
-                                              Chr(Hex_Dec(Naaaa14)) + _
-                                              Chr(Hex_Dec(Naaaa15)) + _
-                                              Chr(Hex_Dec(Naaaa16)) + _
-                                              Chr(Hex_Dec(Naaaa17)) + _
-                                              Chr(Hex_Dec(Naaaa18)) + _
-                                              Chr(Hex_Dec(Naaaa19)) + _
-                                              Chr(Hex_Dec(Naaaa20)) + _
-                                              Chr(Hex_Dec(Naaaa21)) + _
-                                              Chr(Hex_Dec(Naaaa22)) + _
-                                              Chr(Hex_Dec(Naaaa24)) + _
-                                              Chr(Hex_Dec(Naaaa25))
+        ' Each hex field becomes one character, giving a 25-byte frame.
+        Dim Polecenie_Do_Wyslania As String = Chr(Hex_Dec(Bajt1)) + _
+                                              Chr(Hex_Dec(Bajt2)) + _
+                                              Chr(Hex_Dec(Bajt3)) + _
+                                              Chr(Hex_Dec(Bajt4)) + _
+                                              Chr(Hex_Dec(Bajt5)) + _
+                                              Chr(Hex_Dec(Bajt6)) + _
+                                              Chr(Hex_Dec(Bajt7)) + _
+                                              Chr(Hex_Dec(Bajt8)) + _
+                                              Chr(Hex_Dec(Bajt9)) + _
+                                              Chr(Hex_Dec(Bajt10)) + _
+                                              Chr(Hex_Dec(Bajt11)) + _
+                                              Chr(Hex_Dec(Bajt12)) + _
+                                              Chr(Hex_Dec(Bajt13)) + _
+                                              Chr(Hex_Dec(Bajt14)) + _
+                                              Chr(Hex_Dec(Bajt15)) + _
+                                              Chr(Hex_Dec(Bajt16)) + _
+                                              Chr(Hex_Dec(Bajt17)) + _
+                                              Chr(Hex_Dec(Bajt18)) + _
+                                              Chr(Hex_Dec(Bajt19)) + _
+                                              Chr(Hex_Dec(Bajt20)) + _
+                                              Chr(Hex_Dec(Bajt21)) + _
+                                              Chr(Hex_Dec(Bajt22)) + _
+                                              Chr(Hex_Dec(Bajt23)) + _
+                                              Chr(Hex_Dec(Bajt24)) + _
+                                              Chr(Hex_Dec(Bajt25))
 
         Dim Ipendpoint As New IPEndPoint(IPAddress.Parse(AdresBR), PortBR)
         ' A new background thread running Receivedata starts on every attempt. Because it is a
@@ -145,14 +144,12 @@ Partial Public Class Zdarzenia
         ' wait varies: 100.6 becomes 101 and the loop runs until 103.0, about 2.4 s; 100.4 becomes
         ' 100, about 1.6 s.
         CzasStart = DateAndTime.Timer
-9997:
 
 
         While CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer + 1 > CzasStart
             Application.DoEvents()
             ' A reply is examined only once at least 25 characters have arrived.
             If Len(Przyszlo_LAN) > 24 Then
-9998:
 
                 ' Asc reads only the first of the two characters taken by Mid, so this checks that
                 ' the reply starts with byte EB.

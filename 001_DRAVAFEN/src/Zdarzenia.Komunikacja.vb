@@ -9,8 +9,6 @@ Imports System.Net
 Partial Public Class Zdarzenia
     Inherits System.Windows.Forms.Form
 
-#Disable Warning BC42113
-#Enable Warning BC42113
 
 
     Private Sub Wpisz_ustawienia_exportu()
@@ -145,65 +143,65 @@ Partial Public Class Zdarzenia
 
     Public Function Hex_Dec(ByVal Znak) ' Bez znaku
         On Error Resume Next
-        Dim A As Short
-        A = 0
+        Dim Wynik As Short
+        Wynik = 0
 
-        Dim W1, W2 As String
+        Dim Cyfra1, Cyfra2 As String
         ' Only the first two characters are read. Only upper-case A to F are mapped; digit
         ' characters become numbers through the arithmetic. Example: "1F" gives 1 * 16 + 15 = 31.
         If Len(Znak) > 1 Then
-            W1 = Mid$(Znak, 1, 1)
-            If W1 = "A" Then
-                W1 = 10
-            ElseIf W1 = "B" Then
-                W1 = 11
-            ElseIf W1 = "C" Then
-                W1 = 12
-            ElseIf W1 = "D" Then
-                W1 = 13
-            ElseIf W1 = "E" Then
-                W1 = 14
-            ElseIf W1 = "F" Then
-                W1 = 15
+            Cyfra1 = Mid$(Znak, 1, 1)
+            If Cyfra1 = "A" Then
+                Cyfra1 = 10
+            ElseIf Cyfra1 = "B" Then
+                Cyfra1 = 11
+            ElseIf Cyfra1 = "C" Then
+                Cyfra1 = 12
+            ElseIf Cyfra1 = "D" Then
+                Cyfra1 = 13
+            ElseIf Cyfra1 = "E" Then
+                Cyfra1 = 14
+            ElseIf Cyfra1 = "F" Then
+                Cyfra1 = 15
             End If
 
-            W2 = Mid$(Znak, 2, 1)
-            If W2 = "A" Then
-                W2 = 10
-            ElseIf W2 = "B" Then
-                W2 = 11
-            ElseIf W2 = "C" Then
-                W2 = 12
-            ElseIf W2 = "D" Then
-                W2 = 13
-            ElseIf W2 = "E" Then
-                W2 = 14
-            ElseIf W2 = "F" Then
-                W2 = 15
+            Cyfra2 = Mid$(Znak, 2, 1)
+            If Cyfra2 = "A" Then
+                Cyfra2 = 10
+            ElseIf Cyfra2 = "B" Then
+                Cyfra2 = 11
+            ElseIf Cyfra2 = "C" Then
+                Cyfra2 = 12
+            ElseIf Cyfra2 = "D" Then
+                Cyfra2 = 13
+            ElseIf Cyfra2 = "E" Then
+                Cyfra2 = 14
+            ElseIf Cyfra2 = "F" Then
+                Cyfra2 = 15
             End If
-            A = W1 * 16 + W2
+            Wynik = Cyfra1 * 16 + Cyfra2
 
         ElseIf Len(Znak) = 1 Then
-            W2 = Znak
-            If W2 = "A" Then
-                W2 = 10
-            ElseIf W2 = "B" Then
-                W2 = 11
-            ElseIf W2 = "C" Then
-                W2 = 12
-            ElseIf W2 = "D" Then
-                W2 = 13
-            ElseIf W2 = "E" Then
-                W2 = 14
-            ElseIf W2 = "F" Then
-                W2 = 15
+            Cyfra2 = Znak
+            If Cyfra2 = "A" Then
+                Cyfra2 = 10
+            ElseIf Cyfra2 = "B" Then
+                Cyfra2 = 11
+            ElseIf Cyfra2 = "C" Then
+                Cyfra2 = 12
+            ElseIf Cyfra2 = "D" Then
+                Cyfra2 = 13
+            ElseIf Cyfra2 = "E" Then
+                Cyfra2 = 14
+            ElseIf Cyfra2 = "F" Then
+                Cyfra2 = 15
             End If
-            A = W2
+            Wynik = Cyfra2
         ElseIf Len(Znak) = 0 Then
-            A = 0
+            Wynik = 0
         End If
 
-        Hex_Dec = A
+        Hex_Dec = Wynik
     End Function
 
 End Class

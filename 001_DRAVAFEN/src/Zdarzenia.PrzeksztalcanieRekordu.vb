@@ -42,31 +42,30 @@ Partial Public Class Zdarzenia
             PRZE_karta = Mid(Rekord_POBRANY, 13, 8)
         ElseIf test_karta.Text = "2" Then
 
-            Dim DaneD2, DaneN2 As String
-            DaneD2 = ""
-            DaneD2 = Mid(Rekord_POBRANY, 13, 8)
+            Dim karta_z_rekordu, dane As String
+            karta_z_rekordu = Mid(Rekord_POBRANY, 13, 8)
             ' The card list is reopened and scanned from the top for every record. It must be
             ' closed at the end, so the next record can open file number 2 again.
             FileOpen(2, FolderPlikow & "\karty.txt", OpenMode.Input, OpenAccess.Default, OpenShare.Default)
             Do
                 ' Cleared before each read. If Input fails at end of file, the error is skipped
                 ' and the empty value ends the loop instead of repeating the last line.
-                DaneN2 = ""
+                dane = ""
                 ' Input reads one comma-delimited field, so a list line containing a comma is
                 ' split into separate entries.
-                Input(2, DaneN2)
+                Input(2, dane)
                 ' Any entry shorter than 8 characters also ends the scan, so entries after it are
                 ' never compared.
-                If Len(DaneN2) < 8 Then       'koniec pliku - brak danych do porownania
+                If Len(dane) < 8 Then       'koniec pliku - brak danych do porownania
                     Exit Do
                 End If
                 ' The first entry whose first 8 characters match wins, and later duplicates are
                 ' ignored. With no match, PRZE_karta stays empty rather than falling back to the
                 ' raw card.
-                If Mid(DaneN2, 1, 8) = DaneD2 Then
+                If Mid(dane, 1, 8) = karta_z_rekordu Then
                     ' Skips the 8-character card and the one character after it: "1234ABCD-X7"
                     ' gives "X7".
-                    PRZE_karta = Mid(DaneN2, 10)
+                    PRZE_karta = Mid(dane, 10)
                     Exit Do
                 End If
 

@@ -21,27 +21,27 @@ Partial Public Class Zdarzenia
             Przyszlo_LAN = ""
             Dim thrdUDPListener As Threading.Thread
             Dim ConnectTo As IPEndPoint
-            Dim A0 As String = "EB"
-            Dim A0d, A1d, A2d, A3d, A4d, A5d, A6d, A7d, A8d, A9d As String
-            Dim A1 As String = "BB"
-            Dim A1d1, A1d2, A1d3, A1d4, A1d5, A1d6 As String
-            Dim A2 As String = "50"
-            Dim A3 As String = Dec_Hex(Ktora)
-            Dim A4 As String = "00"
-            Dim A5 As String = "00"
-            Dim A6 As String = "00"
-            Dim A7 As String = "00"
-            Dim A8 As String = "00"
-            A0d = "00" : A1d = "00" : A2d = "00" : A3d = "00" : A4d = "00" : A5d = "00" : A6d = "00" : A7d = "00" : A8d = "00" : A9d = "00"
-            A1d1 = "00" : A1d2 = "00" : A1d3 = "00" : A1d4 = "00" : A1d5 = "00" : A1d6 = "00"
+            Dim Bajt1 As String = "EB"
+            Dim Bajt10, Bajt11, Bajt12, Bajt13, Bajt14, Bajt15, Bajt16, Bajt17, Bajt18, Bajt19 As String
+            Dim Bajt2 As String = "BB"
+            Dim Bajt20, Bajt21, Bajt22, Bajt23, Bajt24, Bajt25 As String
+            Dim Bajt3 As String = "50"
+            Dim Bajt4 As String = Dec_Hex(Ktora)
+            Dim Bajt5 As String = "00"
+            Dim Bajt6 As String = "00"
+            Dim Bajt7 As String = "00"
+            Dim Bajt8 As String = "00"
+            Dim Bajt9 As String = "00"
+            Bajt10 = "00" : Bajt11 = "00" : Bajt12 = "00" : Bajt13 = "00" : Bajt14 = "00" : Bajt15 = "00" : Bajt16 = "00" : Bajt17 = "00" : Bajt18 = "00" : Bajt19 = "00"
+            Bajt20 = "00" : Bajt21 = "00" : Bajt22 = "00" : Bajt23 = "00" : Bajt24 = "00" : Bajt25 = "00"
             ' The checksum covers all 25 request bytes, with the last two still "00". CRC_H and
             ' CRC_L are read right after the call, and these two bytes then replace the zeros.
-            LiczbaCCITTdoPoliczenia = A0 & A1 & A2 & A3 & A4 & A5 & A6 & A7 & A8 & A0d & A1d & A2d & A3d & A4d & A5d & A6d & A7d & A8d & A9d & A1d1 & A1d2 & A1d3 & A1d4 & A1d5 & A1d6
+            LiczbaCCITTdoPoliczenia = Bajt1 & Bajt2 & Bajt3 & Bajt4 & Bajt5 & Bajt6 & Bajt7 & Bajt8 & Bajt9 & Bajt10 & Bajt11 & Bajt12 & Bajt13 & Bajt14 & Bajt15 & Bajt16 & Bajt17 & Bajt18 & Bajt19 & Bajt20 & Bajt21 & Bajt22 & Bajt23 & Bajt24 & Bajt25
             LICZENIE_CCITT_ELARM()
-            A1d5 = Dec_Hex(CRC_H)
-            A1d6 = Dec_Hex(CRC_L)
+            Bajt24 = Dec_Hex(CRC_H)
+            Bajt25 = Dec_Hex(CRC_L)
             Refresh()
-            Dim PR As String = Chr(Hex_Dec(A0)) & Chr(Hex_Dec(A1)) & Chr(Hex_Dec(A2)) & Chr(Hex_Dec(A3)) & Chr(Hex_Dec(A4)) & Chr(Hex_Dec(A5)) & Chr(Hex_Dec(A6)) & Chr(Hex_Dec(A7)) & Chr(Hex_Dec(A8)) & Chr(Hex_Dec(A0d)) & Chr(Hex_Dec(A1d)) & Chr(Hex_Dec(A2d)) & Chr(Hex_Dec(A3d)) & Chr(Hex_Dec(A4d)) & Chr(Hex_Dec(A5d)) & Chr(Hex_Dec(A6d)) & Chr(Hex_Dec(A7d)) & Chr(Hex_Dec(A8d)) & Chr(Hex_Dec(A9d)) & Chr(Hex_Dec(A1d1)) & Chr(Hex_Dec(A1d2)) & Chr(Hex_Dec(A1d3)) & Chr(Hex_Dec(A1d4)) & Chr(Hex_Dec(A1d5)) & Chr(Hex_Dec(A1d6))
+            Dim Ramka As String = Chr(Hex_Dec(Bajt1)) & Chr(Hex_Dec(Bajt2)) & Chr(Hex_Dec(Bajt3)) & Chr(Hex_Dec(Bajt4)) & Chr(Hex_Dec(Bajt5)) & Chr(Hex_Dec(Bajt6)) & Chr(Hex_Dec(Bajt7)) & Chr(Hex_Dec(Bajt8)) & Chr(Hex_Dec(Bajt9)) & Chr(Hex_Dec(Bajt10)) & Chr(Hex_Dec(Bajt11)) & Chr(Hex_Dec(Bajt12)) & Chr(Hex_Dec(Bajt13)) & Chr(Hex_Dec(Bajt14)) & Chr(Hex_Dec(Bajt15)) & Chr(Hex_Dec(Bajt16)) & Chr(Hex_Dec(Bajt17)) & Chr(Hex_Dec(Bajt18)) & Chr(Hex_Dec(Bajt19)) & Chr(Hex_Dec(Bajt20)) & Chr(Hex_Dec(Bajt21)) & Chr(Hex_Dec(Bajt22)) & Chr(Hex_Dec(Bajt23)) & Chr(Hex_Dec(Bajt24)) & Chr(Hex_Dec(Bajt25))
             ConnectTo = New IPEndPoint(IPAddress.Parse(AdresBR), PortBR)
             ' The listener starts before the send so that a quick reply is not missed.
             thrdUDPListener = New System.Threading.Thread(AddressOf Receivedata)
@@ -49,7 +49,7 @@ Partial Public Class Zdarzenia
             thrdUDPListener.Start()
             ' Bytes above 7F, such as EB and BB, rely on Chr and Encoding.Default using the same
             ' ANSI code page, so each character maps back to one byte.
-            b = System.Text.ASCIIEncoding.Default.GetBytes(PR)
+            b = System.Text.Encoding.Default.GetBytes(Ramka)
             Przyszlo_LAN = ""
             Client.Send(b, b.Length, ConnectTo)
             CzasStart = DateAndTime.Timer()

@@ -22,7 +22,7 @@ Partial Public Class Zdarzenia
         Liczba_Prob = 4
         Tasma.Maximum = 4
         Tasma.Value = 0
-REPEAT1:
+Proba:
         ' Every attempt clears the previous reply so stale bytes cannot pass the checksum test.
         Od1 = 0
         Od2 = 0
@@ -240,14 +240,14 @@ REPEAT1:
 
                     LICZENIE_CCITT_ELARM()
 
-                    GoTo REPEAT2
+                    GoTo Sprawdz_CRC
 
 
                 End If
             End If
         End While
 
-REPEAT2:
+Sprawdz_CRC:
         ' After a timeout, Od24A and Od25A are still empty and CRC_H/CRC_L still hold the sent
         ' frame's checksum.
         If Od24A & Od25A = Dec_Hex(CRC_H) & Dec_Hex(CRC_L) Then
@@ -267,7 +267,7 @@ REPEAT2:
                 Tasma.Value = Tasma.Maximum - Liczba_Prob
                 ' This blocks the UI thread for 500 ms between attempts.
                 Sleep(500)
-                GoTo REPEAT1
+                GoTo Proba
             End If
 
         End If
