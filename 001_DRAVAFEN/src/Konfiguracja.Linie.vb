@@ -90,9 +90,9 @@ Partial Public Class Konfiguracja
             Dim ssa As String = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
             rs = New ADODB.Recordset
             rs.ActiveConnection = cnbaza
-            ' Cursor type 3 is a static cursor and lock type 3 is optimistic locking, which lets
-            ' the handlers edit fields and call Update on the result.
-            rs.Open(ssa, cnbaza, 3, 3)
+            ' A static cursor with optimistic locking lets the handlers edit fields and call Update
+            ' on the result.
+            rs.Open(ssa, cnbaza, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
             PortBR = rs.Fields("Port").Value
             AdresBR = rs.Fields("Adres").Value
             NazwaBR = rs.Fields("Nazwa").Value
@@ -129,7 +129,7 @@ Partial Public Class Konfiguracja
                 Dim rs9 As ADODB.Recordset
                 rs9 = New ADODB.Recordset
                 rs9.ActiveConnection = cnbaza
-                rs9.Open(ssa, cnbaza, 3, 3)
+                rs9.Open(ssa, cnbaza, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
                 ' A line that answers has the answered type stored in Typ; a blocked line stays
                 ' blocked until Save clears its box.
                 If "A" & rs9.Fields("Status").Value <> "AB" Then rs9.Fields("Status").Value = ""
@@ -245,7 +245,7 @@ Partial Public Class Konfiguracja
             cnbaza3.Open(string_bazy)
             Dim rs3 As New ADODB.Recordset
             rs3.ActiveConnection = cnbaza3
-            rs3.Open(sss, cnbaza3, 3, 3)
+            rs3.Open(sss, cnbaza3, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
             Dim nnn As String
             nnn = "0"
             If rs3.RecordCount = 0 Then
@@ -276,7 +276,7 @@ Partial Public Class Konfiguracja
                 Dim ssa2 As String = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
                 cnbaza2.Open(string_bazy)
                 rs2.ActiveConnection = cnbaza2
-                rs2.Open(ssa2, cnbaza2, 3, 3)
+                rs2.Open(ssa2, cnbaza2, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
                 If rs2.State = 0 OrElse rs2.EOF Then MsgBox("Linia nie została zapisana", vbCritical, "Zalvanix") : Exit Sub
                 rs2.Fields("Adres").Value = txt_IP.Text
                 rs2.Fields("Port").Value = txt_Port.Text
@@ -298,7 +298,7 @@ Partial Public Class Konfiguracja
                 Dim ssa8 As String = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
                 cnbaza8.Open(string_bazy)
                 rs8.ActiveConnection = cnbaza8
-                rs8.Open(ssa8, cnbaza8, 3, 3)
+                rs8.Open(ssa8, cnbaza8, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
                 If rs8.State = 0 OrElse rs8.EOF Then MsgBox("Linia nie została zapisana", vbCritical, "Zalvanix") : Exit Sub
                 rs8.Fields("Adres").Value = txt_IP.Text
                 rs8.Fields("Port").Value = txt_Port.Text
@@ -318,7 +318,7 @@ Partial Public Class Konfiguracja
                 Dim ssa5 As String = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
                 cnbaza5.Open(string_bazy)
                 rs5.ActiveConnection = cnbaza5
-                rs5.Open(ssa5, cnbaza5, 3, 3)
+                rs5.Open(ssa5, cnbaza5, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
                 If rs5.State = 0 OrElse rs5.EOF Then MsgBox("Linia nie została zapisana", vbCritical, "Zalvanix") : Exit Sub
                 rs5.Fields("Adres").Value = txt_IP.Text
                 rs5.Fields("Port").Value = txt_Port.Text
@@ -384,7 +384,7 @@ Partial Public Class Konfiguracja
                 Dim ssa4 As String = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
                 cnbaza4.Open(string_bazy)
                 rs4.ActiveConnection = cnbaza4
-                rs4.Open(ssa4, cnbaza4, 3, 3)
+                rs4.Open(ssa4, cnbaza4, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
                 If rs4.State = 0 OrElse rs4.EOF Then MsgBox("Linia nie została zapisana", vbCritical, "Zalvanix") : Exit Sub
                 rs4.Fields("Adres").Value = txt_IP.Text
                 rs4.Fields("Port").Value = txt_Port.Text
@@ -409,7 +409,7 @@ Partial Public Class Konfiguracja
                 Dim ssa10 As String = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
                 cnbaza10.Open(string_bazy)
                 rs10.ActiveConnection = cnbaza10
-                rs10.Open(ssa10, cnbaza10, 3, 3)
+                rs10.Open(ssa10, cnbaza10, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
                 If rs10.State = 0 OrElse rs10.EOF Then MsgBox("Linia nie została zapisana", vbCritical, "Zalvanix") : Exit Sub
                 rs10.Fields("Nazwa").Value = Nazwa_urzadzenia.Text
                 rs10.Fields("Adres").Value = txt_IP.Text
@@ -462,15 +462,15 @@ Partial Public Class Konfiguracja
         On Error Resume Next
         ramka_2430.Visible = False
         Dim N As Integer = 0
-        ' MsgBox returns 1 when OK is pressed. Cancel leaves the table unchanged.
+        ' Cancel leaves the table unchanged.
         N = MsgBox("Czy chcesz usunąc ostatnią linię", vbOKCancel, "Zalvanix")
-        If N = 1 Then
+        If N = vbOK Then
             Dim cnbaza4 As New ADODB.Connection
             Dim sss As String = "SELECT * FROM gate ORDER By Lp"
             cnbaza4.Open(string_bazy)
             Dim rs4 As New ADODB.Recordset
             rs4.ActiveConnection = cnbaza4
-            rs4.Open(sss, cnbaza4, 3, 3)
+            rs4.Open(sss, cnbaza4, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
             ' The row deleted is always the last one by Lp, whichever line is picked. On an empty
             ' table MoveLast fails and the error is skipped.
             rs4.MoveLast()

@@ -21,8 +21,8 @@ Partial Public Class Konfiguracja
 
 
         Odp_uzytkownika = MsgBox(("Czy chcesz sprawdzić karty wpisane do pamięci rejestratora"), MsgBoxStyle.OkCancel, "Zalvanix")
-        ' MsgBox returns 1 for OK. Cancel or closing the box leaves the check.
-        If Odp_uzytkownika = 1 Then
+        ' Cancel or closing the box leaves the check.
+        If Odp_uzytkownika = vbOK Then
         Else
             Exit Sub
         End If

@@ -149,8 +149,8 @@ Partial Public Class Konfiguracja
         Odp_uzytkownika = 0
 
         Odp_uzytkownika = MsgBox("Czy chcesz wpisać karty do rejestratora DS-2430", MsgBoxStyle.OkCancel, "Zalvanix")
-        ' MsgBox returns 1 for OK; anything else cancels.
-        If Odp_uzytkownika = 1 Then
+        ' Anything but OK cancels.
+        If Odp_uzytkownika = vbOK Then
         Else
             Exit Sub
         End If

@@ -78,8 +78,7 @@ Public Class Start
             MsgBox("Brak dostępu do bazy danych", MsgBoxStyle.Critical, "Zalvanix")
             conn_baza.Close()
             odpowiedz = MsgBox("Program nie może odnaleźć pliku bazy danych" & vbCrLf & "Czy chcesz otworzyć nową bazę?", MsgBoxStyle.YesNo, "Zalvanix")
-            ' Odpowiedź 6 to TAK
-            If odpowiedz = 6 Then
+            If odpowiedz = vbYes Then
                 FileCopy(My.Computer.FileSystem.CurrentDirectory & "\Wz.mdb", "C:\Zalvanix\zalvanix.mdb")
             Else
                 End

@@ -105,7 +105,7 @@ Partial Public Class Zdarzenia
         S25 = Dec_Hex(CRC_L)
 
         Refresh()
-        Dim Wysylanie2 As String = Chr(Hex_Dec(s1)) + Chr(Hex_Dec(s2)) + Chr(Hex_Dec(s3)) + Chr(Hex_Dec(s4)) + Chr(Hex_Dec(s5)) + Chr(Hex_Dec(s6)) + Chr(Hex_Dec(s7)) + Chr(Hex_Dec(s8)) + Chr(Hex_Dec(s9)) + Chr(Hex_Dec(s10)) + Chr(Hex_Dec(s11)) + Chr(Hex_Dec(s12)) + Chr(Hex_Dec(s13)) + Chr(Hex_Dec(s14)) + Chr(Hex_Dec(s15)) + Chr(Hex_Dec(s16)) + Chr(Hex_Dec(s17)) + Chr(Hex_Dec(s18)) + Chr(Hex_Dec(s19)) + Chr(Hex_Dec(s20)) + Chr(Hex_Dec(s21)) + Chr(Hex_Dec(s22)) + Chr(Hex_Dec(s23)) + Chr(Hex_Dec(S24)) + Chr(Hex_Dec(S25))
+        Dim Ramka As String = Chr(Hex_Dec(s1)) + Chr(Hex_Dec(s2)) + Chr(Hex_Dec(s3)) + Chr(Hex_Dec(s4)) + Chr(Hex_Dec(s5)) + Chr(Hex_Dec(s6)) + Chr(Hex_Dec(s7)) + Chr(Hex_Dec(s8)) + Chr(Hex_Dec(s9)) + Chr(Hex_Dec(s10)) + Chr(Hex_Dec(s11)) + Chr(Hex_Dec(s12)) + Chr(Hex_Dec(s13)) + Chr(Hex_Dec(s14)) + Chr(Hex_Dec(s15)) + Chr(Hex_Dec(s16)) + Chr(Hex_Dec(s17)) + Chr(Hex_Dec(s18)) + Chr(Hex_Dec(s19)) + Chr(Hex_Dec(s20)) + Chr(Hex_Dec(s21)) + Chr(Hex_Dec(s22)) + Chr(Hex_Dec(s23)) + Chr(Hex_Dec(S24)) + Chr(Hex_Dec(S25))
 
         Dim EndP As New Net.IPEndPoint(Net.IPAddress.Parse(AdresBR), PortBR)
 
@@ -115,7 +115,7 @@ Partial Public Class Zdarzenia
         ReceiveThread.Start()
         Dim buff As Byte()
         ' Encoding.Default turns each Chr value back into one byte through the system code page.
-        buff = System.Text.Encoding.Default.GetBytes(Wysylanie2)
+        buff = System.Text.Encoding.Default.GetBytes(Ramka)
         ' Cleared before sending, so that only the reply to this request is parsed.
         Przyszlo_LAN = ""
         Client.Send(buff, buff.Length, EndP)

@@ -73,56 +73,56 @@ Module Zmienne_publiczne
     Public Function Hex_Dec(ByVal Znak)
         On Error Resume Next
         Dim Wynik As Int16 = 0
-        Dim ss_Kod As String
-        Dim Liczba_hex As String
+        Dim Cyfra1 As String
+        Dim Cyfra2 As String
         If Len(Znak) > 1 Then
-            ss_Kod = Mid(Znak, 1, 1)
+            Cyfra1 = Mid(Znak, 1, 1)
 
-            If ss_Kod = "A" Then
-                ss_Kod = 10
-            ElseIf ss_Kod = "B" Then
-                ss_Kod = 11
-            ElseIf ss_Kod = "C" Then
-                ss_Kod = 12
-            ElseIf ss_Kod = "D" Then
-                ss_Kod = 13
-            ElseIf ss_Kod = "E" Then
-                ss_Kod = 14
-            ElseIf ss_Kod = "F" Then
-                ss_Kod = 15
+            If Cyfra1 = "A" Then
+                Cyfra1 = 10
+            ElseIf Cyfra1 = "B" Then
+                Cyfra1 = 11
+            ElseIf Cyfra1 = "C" Then
+                Cyfra1 = 12
+            ElseIf Cyfra1 = "D" Then
+                Cyfra1 = 13
+            ElseIf Cyfra1 = "E" Then
+                Cyfra1 = 14
+            ElseIf Cyfra1 = "F" Then
+                Cyfra1 = 15
             End If
-            Liczba_hex = Mid(Znak, 2, 1)
-            If Liczba_hex = "A" Then
-                Liczba_hex = 10
-            ElseIf Liczba_hex = "B" Then
-                Liczba_hex = 11
-            ElseIf Liczba_hex = "C" Then
-                Liczba_hex = 12
-            ElseIf Liczba_hex = "D" Then
-                Liczba_hex = 13
-            ElseIf Liczba_hex = "E" Then
-                Liczba_hex = 14
-            ElseIf Liczba_hex = "F" Then
-                Liczba_hex = 15
+            Cyfra2 = Mid(Znak, 2, 1)
+            If Cyfra2 = "A" Then
+                Cyfra2 = 10
+            ElseIf Cyfra2 = "B" Then
+                Cyfra2 = 11
+            ElseIf Cyfra2 = "C" Then
+                Cyfra2 = 12
+            ElseIf Cyfra2 = "D" Then
+                Cyfra2 = 13
+            ElseIf Cyfra2 = "E" Then
+                Cyfra2 = 14
+            ElseIf Cyfra2 = "F" Then
+                Cyfra2 = 15
             End If
-            Wynik = ss_Kod * 16 + Liczba_hex
+            Wynik = Cyfra1 * 16 + Cyfra2
         Else
             If Len(Znak) = 1 Then
-                Liczba_hex = Znak
-                If Liczba_hex = "A" Then
-                    Liczba_hex = 10
-                ElseIf Liczba_hex = "B" Then
-                    Liczba_hex = 11
-                ElseIf Liczba_hex = "C" Then
-                    Liczba_hex = 12
-                ElseIf Liczba_hex = "D" Then
-                    Liczba_hex = 13
-                ElseIf Liczba_hex = "E" Then
-                    Liczba_hex = 14
-                ElseIf Liczba_hex = "F" Then
-                    Liczba_hex = 15
+                Cyfra2 = Znak
+                If Cyfra2 = "A" Then
+                    Cyfra2 = 10
+                ElseIf Cyfra2 = "B" Then
+                    Cyfra2 = 11
+                ElseIf Cyfra2 = "C" Then
+                    Cyfra2 = 12
+                ElseIf Cyfra2 = "D" Then
+                    Cyfra2 = 13
+                ElseIf Cyfra2 = "E" Then
+                    Cyfra2 = 14
+                ElseIf Cyfra2 = "F" Then
+                    Cyfra2 = 15
                 End If
-                Wynik = (Liczba_hex)
+                Wynik = (Cyfra2)
             Else
                 If Len(Znak) = 0 Then
                     Wynik = 0
