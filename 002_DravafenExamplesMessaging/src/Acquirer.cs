@@ -43,11 +43,11 @@ namespace DravafenExamples.Messaging
 			Iso8583Message request = e.Message as Iso8583Message;
 			if (request != null)
 			{
-                Iso8583Message response = e.Message as Iso8583Message;
-                response.SetResponseMessageTypeIdentifier();
-                // Approved
-                response.Fields.Add(39, "00");
-                _listenerPeer.Send(response);
+				Iso8583Message response = request;
+				response.SetResponseMessageTypeIdentifier();
+				// Approved
+				response.Fields.Add( Field39ResponseCode, "00" );
+				_listenerPeer.Send( response );
 			}
 		}
 

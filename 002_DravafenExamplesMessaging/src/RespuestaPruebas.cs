@@ -94,7 +94,7 @@ namespace DravafenExamples.Messaging
         {
             Iso8583Message respuesta = new Iso8583Message();
             //Diferenciar por operacion
-            switch (Mensaje[(int)TipoCampo.Field3ProcCode].ToString())
+            switch (Mensaje[TipoCampo.Field3ProcCode].ToString())
             {
                 //Consulta Simple
                 case CodigoProcesamiento.ConsultaSimple:
@@ -270,8 +270,8 @@ namespace DravafenExamples.Messaging
             if (nombreString.Length < 10) longitudNombre = "0" + longitudNombre;
             longitudNombre = longitudNombre + nombreString;
             //Adjuntar campos
-            respuesta.Fields.Add((int)TipoCampo.Field39Respuesta, CodigoRespuesta.RespuestaExitosa.ToString());
-            respuesta.Fields.Add((int)TipoCampo.Field44InfoNombre, longitudNombre);
+            respuesta.Fields.Add(TipoCampo.Field39Respuesta, CodigoRespuesta.RespuestaExitosa.ToString());
+            respuesta.Fields.Add(TipoCampo.Field44InfoNombre, longitudNombre);
 
             return respuesta;
         }
@@ -280,7 +280,7 @@ namespace DravafenExamples.Messaging
         {
             Iso8583Message respuesta = new Iso8583Message();
 
-            respuesta.Fields.Add((int)TipoCampo.Field39Respuesta, CodigoRespuesta.TDDinvalida.ToString());
+            respuesta.Fields.Add(TipoCampo.Field39Respuesta, CodigoRespuesta.TDDinvalida.ToString());
             return respuesta;
         }
         #endregion
@@ -303,13 +303,13 @@ namespace DravafenExamples.Messaging
             using SqlCommand command = cxn.CreateCommand(); 
             command.CommandText = strQuery;
             command.Parameters.Add(new SqlParameter("@tarjetaDebito", numeroTarjetaDebito));
-            StringBuilder x = new StringBuilder();
+            StringBuilder texto = new StringBuilder();
             using SqlDataReader rdr = command.ExecuteReader();
             while (rdr.Read())
             {
-                x.Append(rdr.GetString(0));
+                texto.Append(rdr.GetString(0));
             }
-            productos = x.ToString();
+            productos = texto.ToString();
             cxn.Close();
            
             //Modificar string para adecuarse a los campos de la iso
@@ -321,9 +321,9 @@ namespace DravafenExamples.Messaging
             if (productos.Length < 10) longitudProductos = "0" + longitudProductos;
             longitudProductos = longitudProductos + productos;
             //Adjuntar campos
-            respuesta.Fields.Add((int)TipoCampo.Field39Respuesta, CodigoRespuesta.RespuestaExitosa.ToString());
-            respuesta.Fields.Add((int)TipoCampo.Field44InfoNombre, longitudNombre);
-            respuesta.Fields.Add((int)TipoCampo.Field48Productos, longitudProductos);
+            respuesta.Fields.Add(TipoCampo.Field39Respuesta, CodigoRespuesta.RespuestaExitosa.ToString());
+            respuesta.Fields.Add(TipoCampo.Field44InfoNombre, longitudNombre);
+            respuesta.Fields.Add(TipoCampo.Field48Productos, longitudProductos);
 
 
             return respuesta;
@@ -333,7 +333,7 @@ namespace DravafenExamples.Messaging
         {
             Iso8583Message respuesta = new Iso8583Message();
 
-            respuesta.Fields.Add((int)TipoCampo.Field39Respuesta, CodigoRespuesta.TDDinvalida.ToString());
+            respuesta.Fields.Add(TipoCampo.Field39Respuesta, CodigoRespuesta.TDDinvalida.ToString());
             return respuesta;
         }
         #endregion
@@ -344,8 +344,8 @@ namespace DravafenExamples.Messaging
             Iso8583Message respuesta = new Iso8583Message();
 
             string numeroTDC = "123456789012345678901234";
-            respuesta.Fields.Add((int)TipoCampo.Field39Respuesta, CodigoRespuesta.RespuestaExitosa.ToString());
-            respuesta.Fields.Add((int)TipoCampo.Field48Productos, numeroTDC);
+            respuesta.Fields.Add(TipoCampo.Field39Respuesta, CodigoRespuesta.RespuestaExitosa.ToString());
+            respuesta.Fields.Add(TipoCampo.Field48Productos, numeroTDC);
 
 
             return respuesta;
@@ -355,7 +355,7 @@ namespace DravafenExamples.Messaging
         {
             Iso8583Message respuesta = new Iso8583Message();
 
-            respuesta.Fields.Add((int)TipoCampo.Field39Respuesta, CodigoRespuesta.TDDinvalida.ToString());
+            respuesta.Fields.Add(TipoCampo.Field39Respuesta, CodigoRespuesta.TDDinvalida.ToString());
             return respuesta;
         }
         #endregion
@@ -367,8 +367,8 @@ namespace DravafenExamples.Messaging
             Iso8583Message respuesta = new Iso8583Message();
 
             string numTDC = "123456789012345678901234";
-            respuesta.Fields.Add((int)TipoCampo.Field39Respuesta, CodigoRespuesta.RespuestaExitosa.ToString());
-            respuesta.Fields.Add((int)TipoCampo.Field48Productos, numTDC);
+            respuesta.Fields.Add(TipoCampo.Field39Respuesta, CodigoRespuesta.RespuestaExitosa.ToString());
+            respuesta.Fields.Add(TipoCampo.Field48Productos, numTDC);
 
 
             return respuesta;
@@ -378,7 +378,7 @@ namespace DravafenExamples.Messaging
         {
             Iso8583Message respuesta = new Iso8583Message();
 
-            respuesta.Fields.Add((int)TipoCampo.Field39Respuesta, CodigoRespuesta.TDDinvalida.ToString());
+            respuesta.Fields.Add(TipoCampo.Field39Respuesta, CodigoRespuesta.TDDinvalida.ToString());
             return respuesta;
         }
         #endregion
@@ -389,8 +389,8 @@ namespace DravafenExamples.Messaging
             Iso8583Message respuesta = new Iso8583Message();
 
             string codRes = "123456789012345678901234";
-            respuesta.Fields.Add((int)TipoCampo.Field39Respuesta, CodigoRespuesta.RespuestaExitosa.ToString());
-            respuesta.Fields.Add((int)TipoCampo.Field48Productos, codRes);
+            respuesta.Fields.Add(TipoCampo.Field39Respuesta, CodigoRespuesta.RespuestaExitosa.ToString());
+            respuesta.Fields.Add(TipoCampo.Field48Productos, codRes);
 
 
             return respuesta;
@@ -400,7 +400,7 @@ namespace DravafenExamples.Messaging
         {
             Iso8583Message respuesta = new Iso8583Message();
 
-            respuesta.Fields.Add((int)TipoCampo.Field39Respuesta, CodigoRespuesta.MontoInvalido.ToString());
+            respuesta.Fields.Add(TipoCampo.Field39Respuesta, CodigoRespuesta.MontoInvalido.ToString());
             return respuesta;
         }
         #endregion
@@ -412,8 +412,8 @@ namespace DravafenExamples.Messaging
             Iso8583Message respuesta = new Iso8583Message();
 
             string codRes = "123456789012345678901234567890123456";
-            respuesta.Fields.Add((int)TipoCampo.Field39Respuesta, CodigoRespuesta.RespuestaExitosa.ToString());
-            respuesta.Fields.Add((int)TipoCampo.Field48Productos, codRes);
+            respuesta.Fields.Add(TipoCampo.Field39Respuesta, CodigoRespuesta.RespuestaExitosa.ToString());
+            respuesta.Fields.Add(TipoCampo.Field48Productos, codRes);
 
 
             return respuesta;
@@ -423,19 +423,19 @@ namespace DravafenExamples.Messaging
         {
             Iso8583Message respuesta = new Iso8583Message();
 
-            respuesta.Fields.Add((int)TipoCampo.Field39Respuesta, CodigoRespuesta.TDDinvalida.ToString());
+            respuesta.Fields.Add(TipoCampo.Field39Respuesta, CodigoRespuesta.TDDinvalida.ToString());
             return respuesta;
         }
         #endregion
 
-        #region "Respuesta Pagos TDC externa distinto cliente
+        #region Respuesta Pagos TDC externa distinto cliente
         public static Iso8583Message RespuestaPagosTDCExternaDistintoClienteExitoso(Iso8583Message Mensaje)
         {
             Iso8583Message respuesta = new Iso8583Message();
 
             string codRes = "123456789012345678901234";
-            respuesta.Fields.Add((int)TipoCampo.Field39Respuesta, CodigoRespuesta.RespuestaExitosa.ToString());
-            respuesta.Fields.Add((int)TipoCampo.Field44InfoNombre, codRes);
+            respuesta.Fields.Add(TipoCampo.Field39Respuesta, CodigoRespuesta.RespuestaExitosa.ToString());
+            respuesta.Fields.Add(TipoCampo.Field44InfoNombre, codRes);
 
 
             return respuesta;
@@ -445,7 +445,7 @@ namespace DravafenExamples.Messaging
         {
             Iso8583Message respuesta = new Iso8583Message();
 
-            respuesta.Fields.Add((int)TipoCampo.Field39Respuesta, CodigoRespuesta.DocumentoIdentidadInvalido.ToString());
+            respuesta.Fields.Add(TipoCampo.Field39Respuesta, CodigoRespuesta.DocumentoIdentidadInvalido.ToString());
             return respuesta;
         }
         #endregion
@@ -457,8 +457,8 @@ namespace DravafenExamples.Messaging
             Iso8583Message respuesta = new Iso8583Message();
 
             string concepto = "123456789012345678901234567890123456789012345678";
-            respuesta.Fields.Add((int)TipoCampo.Field39Respuesta, CodigoRespuesta.RespuestaExitosa.ToString());
-            respuesta.Fields.Add((int)TipoCampo.Field48Productos, concepto);
+            respuesta.Fields.Add(TipoCampo.Field39Respuesta, CodigoRespuesta.RespuestaExitosa.ToString());
+            respuesta.Fields.Add(TipoCampo.Field48Productos, concepto);
             
 
             return respuesta;
@@ -469,7 +469,7 @@ namespace DravafenExamples.Messaging
             Iso8583Message respuesta = new Iso8583Message();
 
             int codRes = CodigoRespuesta.Cuenta1invalida;
-            respuesta.Fields.Add((int)TipoCampo.Field39Respuesta, codRes.ToString());
+            respuesta.Fields.Add(TipoCampo.Field39Respuesta, codRes.ToString());
 
 
             return respuesta;
@@ -483,8 +483,8 @@ namespace DravafenExamples.Messaging
             Iso8583Message respuesta = new Iso8583Message();
 
             string concepto = "123456789012345678901234";
-            respuesta.Fields.Add((int)TipoCampo.Field39Respuesta, CodigoRespuesta.RespuestaExitosa.ToString());
-            respuesta.Fields.Add((int)TipoCampo.Field48Productos, concepto);
+            respuesta.Fields.Add(TipoCampo.Field39Respuesta, CodigoRespuesta.RespuestaExitosa.ToString());
+            respuesta.Fields.Add(TipoCampo.Field48Productos, concepto);
 
 
             return respuesta;
@@ -495,7 +495,7 @@ namespace DravafenExamples.Messaging
             Iso8583Message respuesta = new Iso8583Message();
 
             int codRes = CodigoRespuesta.Cuenta1invalida;
-            respuesta.Fields.Add((int)TipoCampo.Field39Respuesta, codRes.ToString());
+            respuesta.Fields.Add(TipoCampo.Field39Respuesta, codRes.ToString());
 
 
             return respuesta;
@@ -508,8 +508,8 @@ namespace DravafenExamples.Messaging
             Iso8583Message respuesta = new Iso8583Message();
 
             string codRes = "123456789012345678901234567890123456";
-            respuesta.Fields.Add((int)TipoCampo.Field39Respuesta, CodigoRespuesta.RespuestaExitosa.ToString());
-            respuesta.Fields.Add((int)TipoCampo.Field48Productos, codRes);
+            respuesta.Fields.Add(TipoCampo.Field39Respuesta, CodigoRespuesta.RespuestaExitosa.ToString());
+            respuesta.Fields.Add(TipoCampo.Field48Productos, codRes);
 
 
             return respuesta;
@@ -519,7 +519,7 @@ namespace DravafenExamples.Messaging
         {
             Iso8583Message respuesta = new Iso8583Message();
 
-            respuesta.Fields.Add((int)TipoCampo.Field39Respuesta, CodigoRespuesta.MontoInvalido.ToString());
+            respuesta.Fields.Add(TipoCampo.Field39Respuesta, CodigoRespuesta.MontoInvalido.ToString());
             return respuesta;
         }
         #endregion
@@ -530,8 +530,8 @@ namespace DravafenExamples.Messaging
             Iso8583Message respuesta = new Iso8583Message();
 
             string codRes = "123456789012345678901234";
-            respuesta.Fields.Add((int)TipoCampo.Field39Respuesta, CodigoRespuesta.RespuestaExitosa.ToString());
-            respuesta.Fields.Add((int)TipoCampo.Field48Productos, codRes);
+            respuesta.Fields.Add(TipoCampo.Field39Respuesta, CodigoRespuesta.RespuestaExitosa.ToString());
+            respuesta.Fields.Add(TipoCampo.Field48Productos, codRes);
 
 
             return respuesta;
@@ -541,7 +541,7 @@ namespace DravafenExamples.Messaging
         {
             Iso8583Message respuesta = new Iso8583Message();
 
-            respuesta.Fields.Add((int)TipoCampo.Field39Respuesta, CodigoRespuesta.DocumentoIdentidadInvalido.ToString());
+            respuesta.Fields.Add(TipoCampo.Field39Respuesta, CodigoRespuesta.DocumentoIdentidadInvalido.ToString());
             return respuesta;
         }
         #endregion
@@ -579,21 +579,21 @@ namespace DravafenExamples.Messaging
             command.Parameters.Add(parametro4);
             command.CommandText = strQuery;
 
-            string respuesta2 = "";
+            string movimientos = "";
             using SqlDataReader rdr = command.ExecuteReader();
-            StringBuilder x = new StringBuilder();
+            StringBuilder texto = new StringBuilder();
             while (rdr.Read())
             {
-                x.Append(rdr.GetString(0));
+                texto.Append(rdr.GetString(0));
             }
-            respuesta2 = x.ToString();
+            movimientos = texto.ToString();
             cxn.Close();
-            String largo = respuesta2.Length.ToString("000");
+            String largo = movimientos.Length.ToString("000");
             String indicadorRespuesta = "00";
-            largo = largo + respuesta2;
-            respuesta.Fields.Add((int)TipoCampo.Field39Respuesta, CodigoRespuesta.RespuestaExitosa.ToString());
-            respuesta.Fields.Add((int)TipoCampo.Field48Productos, largo);
-            respuesta.Fields.Add((int)TipoCampo.Field25IndicadorRespuesta, indicadorRespuesta);
+            largo = largo + movimientos;
+            respuesta.Fields.Add(TipoCampo.Field39Respuesta, CodigoRespuesta.RespuestaExitosa.ToString());
+            respuesta.Fields.Add(TipoCampo.Field48Productos, largo);
+            respuesta.Fields.Add(TipoCampo.Field25IndicadorRespuesta, indicadorRespuesta);
             return respuesta;
         }
 
@@ -601,7 +601,7 @@ namespace DravafenExamples.Messaging
         {
             Iso8583Message respuesta = new Iso8583Message();
 
-            respuesta.Fields.Add((int)TipoCampo.Field39Respuesta, CodigoRespuesta.DocumentoIdentidadInvalido.ToString());
+            respuesta.Fields.Add(TipoCampo.Field39Respuesta, CodigoRespuesta.DocumentoIdentidadInvalido.ToString());
             return respuesta;
         }
         #endregion
